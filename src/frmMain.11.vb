@@ -1,0 +1,8 @@
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+#Region "Vom Windows Form Designer generierter Code"
+
+#End Region
+
+End Class
