@@ -150,9 +150,9 @@ Partial Public Class frmMain
 
         Dim tmp As String
         If InStr(htmltext, "[Standardschrift]"">") > 0 Then
-            tmp = "font-size:" & FontSizes(Val(Left(Standardschrift, 1)) - 1) & "pt; font-family:" & FontNames(Val(Right(Standardschrift, 1))) & ";"
+            tmp = "font-size:" & FontSizes(Val(Strings.Left(Standardschrift, 1)) - 1) & "pt; font-family:" & FontNames(Val(Strings.Right(Standardschrift, 1))) & ";"
         Else
-            tmp = "<basefont size=""" & Left(Standardschrift, 1) & """ face=""" & FontNames(Val(Right(Standardschrift, 1))) & """>"
+            tmp = "<basefont size=""" & Strings.Left(Standardschrift, 1) & """ face=""" & FontNames(Val(Strings.Right(Standardschrift, 1))) & """>"
         End If
         htmltext = Replace(htmltext, "[Standardschrift]", tmp)
         htmltext = Replace(htmltext, "[PgmPfad]", My.Application.Info.DirectoryPath)

@@ -173,7 +173,7 @@ Partial Public Class frmMain
                 ' This is the drive the program runs from. Stored paths are moved onto it, so a
                 ' portable install still finds its folders after the drive letter changes.
                 Rootpath = System.IO.Path.GetPathRoot(Inhalt)
-                If Not Rootpath.EndsWith("\") Then Rootpath &= "\"
+                If Not Rootpath.EndsWith(IO.Path.DirectorySeparatorChar) Then Rootpath &= "\"
 
                 ' Index 0 is skipped, so the first line of the file is never read as a setting.
                 ' Each key is matched on its first 8 characters only. Each Substring offset is the
@@ -302,7 +302,7 @@ Partial Public Class frmMain
     Private Function CheckChangeRoot(ByVal Root As String, ByVal Pfadtext As String) As String
         If System.IO.Path.GetPathRoot(Pfadtext) <> Root Then
             Dim Rt As String = System.IO.Path.GetPathRoot(Pfadtext)
-            If Not Rt.EndsWith("\") Then Rt &= "\"
+            If Not Rt.EndsWith(IO.Path.DirectorySeparatorChar) Then Rt &= "\"
             Pfadtext = Root & Pfadtext.Substring(Rt.Length)
         End If
         Return Pfadtext

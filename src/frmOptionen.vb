@@ -208,9 +208,9 @@ Friend Class frmOptionen
                 If InStr(strContent, "[Standardschrift]"">") > 0 Then
                     ' The preview uses the saved Standardschrift, not ZwSchrift, so a font picked
                     ' but not yet applied does not show here.
-                    strSchrift = "font-size:" & FontSizes(Val(Left(Standardschrift, 1)) - 1) & "pt; font-family:" & FontNames(Val(Right(Standardschrift, 1))) & ";"
+                    strSchrift = "font-size:" & FontSizes(Val(Strings.Left(Standardschrift, 1)) - 1) & "pt; font-family:" & FontNames(Val(Strings.Right(Standardschrift, 1))) & ";"
                 Else
-                    strSchrift = "<basefont size=""" & Left(Standardschrift, 1) & """ face=""" & FontNames(Val(Right(Standardschrift, 1))) & """>"
+                    strSchrift = "<basefont size=""" & Strings.Left(Standardschrift, 1) & """ face=""" & FontNames(Val(Strings.Right(Standardschrift, 1))) & """>"
                 End If
 
                 strContent = Replace(strContent, "[Standardschrift]", strSchrift)
@@ -259,7 +259,7 @@ Friend Class frmOptionen
         ComboBox2.Items.Add(FontNames(4))
         ComboBox2.Items.Add(FontNames(5))
         ' Setting SelectedIndex raises Combobox2_SelectedIndexChanged, which rewrites ZwSchrift.
-        ComboBox2.SelectedIndex = Val(Right(Standardschrift, 1))
+        ComboBox2.SelectedIndex = Val(Strings.Right(Standardschrift, 1))
 
         ComboBox3.Items.Add(FontSizes(0))
         ComboBox3.Items.Add(FontSizes(1))
@@ -268,7 +268,7 @@ Friend Class frmOptionen
         ComboBox3.Items.Add(FontSizes(4))
         ComboBox3.Items.Add(FontSizes(5))
         ComboBox3.Items.Add(FontSizes(6))
-        ComboBox3.SelectedIndex = Val(Left(Standardschrift, 1)) - 1
+        ComboBox3.SelectedIndex = Val(Strings.Left(Standardschrift, 1)) - 1
 
         ZwKapVorlage = Kapitelvorlage
         ZwDokVorlage = Dokumentenvorlage
@@ -476,9 +476,9 @@ Friend Class frmOptionen
                         strHTM = My.Computer.FileSystem.ReadAllText(ZwPfadVorlagen & ZwDokVorlage, System.Text.Encoding.UTF8)
 
                         If InStr(strHTM, "[Standardschrift]"">") > 0 Then
-                            strSchrift = "font-size:" & FontSizes(Val(Left(Standardschrift, 1)) - 1) & "pt; font-family:" & FontNames(Val(Right(Standardschrift, 1))) & ";"
+                            strSchrift = "font-size:" & FontSizes(Val(Strings.Left(Standardschrift, 1)) - 1) & "pt; font-family:" & FontNames(Val(Strings.Right(Standardschrift, 1))) & ";"
                         Else
-                            strSchrift = "<basefont size=""" & Left(Standardschrift, 1) & """ face=""" & FontNames(Val(Right(Standardschrift, 1))) & """>"
+                            strSchrift = "<basefont size=""" & Strings.Left(Standardschrift, 1) & """ face=""" & FontNames(Val(Strings.Right(Standardschrift, 1))) & """>"
                         End If
                         strHTM = Replace(strHTM, "[Standardschrift]", strSchrift)
                         strHTM = Replace(strHTM, "[PfadVorlagen]", ZwPfadVorlagen)
@@ -545,9 +545,9 @@ Friend Class frmOptionen
                         strHTM = My.Computer.FileSystem.ReadAllText(ZwPfadVorlagen & ZwKapVorlage, System.Text.Encoding.UTF8)
                         'Suchen nach [Standardschrift]
                         If InStr(strHTM, "[Standardschrift]"">") > 0 Then
-                            strSchrift = "font-size:" & FontSizes(Val(Left(Standardschrift, 1)) - 1) & "pt; font-family:" & FontNames(Val(Right(Standardschrift, 1))) & ";"
+                            strSchrift = "font-size:" & FontSizes(Val(Strings.Left(Standardschrift, 1)) - 1) & "pt; font-family:" & FontNames(Val(Strings.Right(Standardschrift, 1))) & ";"
                         Else
-                            strSchrift = "<basefont size=""" & Left(Standardschrift, 1) & """ face=""" & FontNames(Val(Right(Standardschrift, 1))) & """>"
+                            strSchrift = "<basefont size=""" & Strings.Left(Standardschrift, 1) & """ face=""" & FontNames(Val(Strings.Right(Standardschrift, 1))) & """>"
                         End If
 
                         strHTM = Replace(strHTM, "[Standardschrift]", strSchrift)

@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Friend Class frmTip
+Partial Friend Class frmTip
 	Inherits System.Windows.Forms.Form
 	
 	Dim Tips As New Collection

@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Friend Class frmVPwt
+Partial Friend Class frmVPwt
 	Inherits System.Windows.Forms.Form
 
 	Private Sub AbbrechenButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles AbbrechenButton.Click

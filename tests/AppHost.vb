@@ -1,0 +1,87 @@
+Imports System.Threading
+
+''' <summary>
+''' Starts the program once for all tests, as its Window does (My.MyApplication opens frmMain), on a
+''' thread of its own; tests run their steps on that thread and answer its modal dialogs.
+''' </summary>
+Public Module AppHost
+    Public Window As frmMain
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "bookme-tests")
+    Private ReadOnly Loaded As New ManualResetEvent(False)
+
+    Private Class TestApplication
+        Inherits WindowsApplication1.My.MyApplication
+
+        Protected Overrides Sub OnCreateMainForm()
+            MyBase.OnCreateMainForm()
+            Window = CType(MainForm, frmMain)
+            AddHandler MainForm.Load, Sub() Loaded.Set()
+        End Sub
+    End Class
+
+    ''' <summary>Writes the cfg that the start reads, then starts the program unless it runs.</summary>
+    Public Sub Start()
+        SyncLock Folder
+            If Window IsNot Nothing Then Return
+            Directory.CreateDirectory(Folder)
+            File.WriteAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "App", "AppInfo", "BookME4Portable.cfg"),
+                "Diese Datei darf nur vom Administrator geändert werden!" & vbCrLf &
+                "[PfadVorlagen]=" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "BookME", "Formatvorlagen") & "/" & vbCrLf &
+                "[PfadDateien]=" & Folder & "/" & vbCrLf & "[PfadBilder]=" & Folder & "/" & vbCrLf &
+                "[PgmUpdate]=0" & vbCrLf & "[ShowAtStartup]=0" & vbCrLf & "[AutoLaden]=0" & vbCrLf &
+                "[Minuten]=0" & vbCrLf & "[FontStandard]=24" & vbCrLf & "[StoreOptions]=1")
+            Dim UiThread As New Thread(Sub() Call New TestApplication().Run(New String() {}))
+            UiThread.SetApartmentState(ApartmentState.STA)
+            UiThread.IsBackground = True
+            UiThread.Start()
+            If Not Loaded.WaitOne(60000) Then Throw New TimeoutException("frmMain did not load")
+        End SyncLock
+    End Sub
+
+    ''' <summary>Runs a step on the program's thread and waits for it.</summary>
+    Public Sub Ui(Action As Action)
+        Window.Invoke(Action)
+    End Sub
+
+    Public Function Ui(Of T)(Func As Func(Of T)) As T
+        Return CType(Window.Invoke(Func), T)
+    End Function
+
+    ''' <summary>Starts a step that opens a modal dialog; the test answers it with Answer.</summary>
+    Public Function UiAsync(Action As Action) As IAsyncResult
+        Return Window.BeginInvoke(Action)
+    End Function
+
+    ''' <summary>Waits for an open form whose type name or caption holds Name.</summary>
+    Public Function WaitForm(Name As String, Optional Seconds As Integer = 20) As Form
+        Dim Limit As Date = Date.Now.AddSeconds(Seconds)
+        Do
+            Dim Found As Form = Ui(Function() Application.OpenForms.Cast(Of Form)().LastOrDefault(
+                Function(f) f IsNot Window AndAlso f.Visible AndAlso (f.GetType().Name.Contains(Name) OrElse f.Text.Contains(Name))))
+            If Found IsNot Nothing Then Return Found
+            If Date.Now > Limit Then Throw New TimeoutException("no dialog " & Name)
+            Thread.Sleep(100)
+        Loop
+    End Function
+
+    ''' <summary>Waits for a message box, clicks its button Button and returns the message text.</summary>
+    Public Function Answer(Optional Button As String = "OK") As String
+        Dim Box As Form = WaitForm("MessageBox")
+        Return Ui(Function()
+                      Dim Text As String = String.Join(" ", AllControls(Box).OfType(Of Label)().Select(Function(l) l.Text))
+                      If Text = "" Then Text = Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Box)
+                      AllControls(Box).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = Button).PerformClick()
+                      Return Text
+                  End Function)
+    End Function
+
+    Public Function AllControls(Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>Waits until a step started with UiAsync has ended.</summary>
+    Public Sub Finish(Started As IAsyncResult)
+        If Not Started.AsyncWaitHandle.WaitOne(60000) Then Throw New TimeoutException("step did not end")
+        Window.EndInvoke(Started)
+    End Sub
+End Module
