@@ -6,7 +6,7 @@ Imports System.Threading
 ''' </summary>
 Public Module AppHost
     Public Window As frmMain
-    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "bookme-tests")
+    Public ReadOnly Folder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "work")
     Private ReadOnly Loaded As New ManualResetEvent(False)
 
     Private Class TestApplication
