@@ -181,7 +181,7 @@ Friend Class frmOptionen
                 If .ShowDialog = Windows.Forms.DialogResult.OK And Len(.FileName) > 0 Then
                     ' Only the file name is kept. It is read again later as ZwPfadVorlagen plus
                     ' this name.
-                    arrName = Split(.FileName, "\")
+                    arrName = Split(.FileName, IO.Path.DirectorySeparatorChar)
                     Label4.Text = arrName(UBound(arrName))
                     If Frame2.Text = "Dokument" Then
                         ZwDokVorlage = Label4.Text
