@@ -46,7 +46,7 @@ Partial Friend Class frmExportieren
                                 If frmMain.TreeView1.SelectedNode.Name = "K000011" Then
                                     ' The header is "BookME47" followed by the splitter
                                     ' distance as five digits, for example 230 gives "00230".
-                                    datastream = "BookME47" & Format(frmMain.SplitContainer1.SplitterDistance, "00000") & maskChar(frmMain.TreeView1.SelectedNode.Text) & vbTab & "K000000K000011" & Module1.RText(Module1.RTextPtr) & eos
+                                    datastream = "BookME47" & Format(frmMain.SplitContainer1.SplitterDistance, "00000") & frmMain.TreeView1.SelectedNode.Text & vbTab & "K000000K000011" & Module1.RText(Module1.RTextPtr) & eos
                                 Else
                                     ' This writes two records: the root page under
                                     ' K000000/K000011, then the selected page. "K00002" plus
@@ -54,8 +54,9 @@ Partial Friend Class frmExportieren
                                     ' id pair like the first one. The root index comes from
                                     ' characters 2 to 6 of the name, for example "K000011"
                                     ' gives 1.
-                                    datastream = "BookME47" & Format(frmMain.SplitContainer1.SplitterDistance, "00000") & maskChar(frmMain.TreeView1.Nodes(0).Text) & vbTab & "K000000K000011" & Module1.RText(Val(Mid(frmMain.TreeView1.Nodes(0).Name, 2, 5))) & eos & maskChar(frmMain.TreeView1.SelectedNode.Text) & vbTab & "K000011K00002" & Microsoft.VisualBasic.Right(frmMain.TreeView1.SelectedNode.Name, 1) & Module1.RText(Module1.RTextPtr) & eos
+                                    datastream = "BookME47" & Format(frmMain.SplitContainer1.SplitterDistance, "00000") & frmMain.TreeView1.Nodes(0).Text & vbTab & "K000000K000011" & Module1.RText(Val(Mid(frmMain.TreeView1.Nodes(0).Name, 2, 5))) & eos & frmMain.TreeView1.SelectedNode.Text & vbTab & "K000011K00002" & Microsoft.VisualBasic.Right(frmMain.TreeView1.SelectedNode.Name, 1) & Module1.RText(Module1.RTextPtr) & eos
                                 End If
+                                datastream &= "UTF-8"
                                 DatastreamSpeichern(PfadundDatei.Text)
 
                             Case "(HTM)"
@@ -190,7 +191,7 @@ Partial Friend Class frmExportieren
                                 "<UL>" & vbCrLf &
                                 " <LI> <OBJECT type=""text/sitemap"">" & vbCrLf &
                                 " <param name=""Name"" value=""" & maskChar(frmMain.TreeView1.SelectedNode.Text) & """>" & vbCrLf &
-                                " <param name=""Local"" value=""" & indexName & """>" & vbCrLf &
+                                " <param name=""Local"" value=""bme" & Format(bmeNum, "00000") & ".htm"">" & vbCrLf &
                                 " <param name=""ImageNumber"" value=""1"">" & vbCrLf &
                                 " </OBJECT>" & vbCrLf &
                                 " <UL>" & vbCrLf & vbCrLf &
@@ -423,6 +424,7 @@ Partial Friend Class frmExportieren
                     End If
                     ' The dialog closes only after an export that did not throw. After an
                     ' error the Catch shows a message and the dialog stays on step 4.
+                    Me.Close()
                     MyBase.Dispose()
 
             End Select

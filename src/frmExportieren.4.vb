@@ -209,13 +209,13 @@ Partial Friend Class frmExportieren
             Pfad = Pfad + "\"
 
             ' Anlegen von Bildern und JScript und sonstigen benötigten Dateien
-            My.Resources.Buch.Save(Pfad & "images\Buch.gif")
-            My.Resources.Dokument2.Save(Pfad & "images\Dokument2.gif")
-            My.Resources.empty.Save(Pfad & "images\empty.gif")
-            My.Resources.Kapitel.Save(Pfad & "images\Kapitel.gif")
-            My.Resources.KapitelClosed.Save(Pfad & "images\KapitelClosed.gif")
-            My.Resources.nolines_minus.Save(Pfad & "images\nolines_minus.gif")
-            My.Resources.nolines_plus.Save(Pfad & "images\nolines_plus.gif")
+            My.Resources.Buch.Save(Replace(Pfad & "images\Buch.gif", "\", IO.Path.DirectorySeparatorChar))
+            My.Resources.Dokument2.Save(Replace(Pfad & "images\Dokument2.gif", "\", IO.Path.DirectorySeparatorChar))
+            My.Resources.empty.Save(Replace(Pfad & "images\empty.gif", "\", IO.Path.DirectorySeparatorChar))
+            My.Resources.Kapitel.Save(Replace(Pfad & "images\Kapitel.gif", "\", IO.Path.DirectorySeparatorChar))
+            My.Resources.KapitelClosed.Save(Replace(Pfad & "images\KapitelClosed.gif", "\", IO.Path.DirectorySeparatorChar))
+            My.Resources.nolines_minus.Save(Replace(Pfad & "images\nolines_minus.gif", "\", IO.Path.DirectorySeparatorChar))
+            My.Resources.nolines_plus.Save(Replace(Pfad & "images\nolines_plus.gif", "\", IO.Path.DirectorySeparatorChar))
             System.IO.File.WriteAllText(Pfad & "toc.css", My.Resources.toc, System.Text.Encoding.UTF8)
             System.IO.File.WriteAllText(Pfad & "toc.js", My.Resources.toc1, System.Text.Encoding.UTF8)
 

@@ -446,13 +446,13 @@ Partial Class frmExportieren
             Projektverzeichnis &= "\" 'backslash
 
             'BILDER SPEICHERN
-            My.Resources.Buch.Save(Projektverzeichnis & "images\Buch.gif")
-            My.Resources.Dokument2.Save(Projektverzeichnis & "images\Dokument2.gif")
-            My.Resources.empty.Save(Projektverzeichnis & "images\empty.gif")
-            My.Resources.Kapitel.Save(Projektverzeichnis & "images\Kapitel.gif")
-            My.Resources.KapitelClosed.Save(Projektverzeichnis & "images\KapitelClosed.gif")
-            My.Resources.nolines_minus.Save(Projektverzeichnis & "images\nolines_minus.gif")
-            My.Resources.nolines_plus.Save(Projektverzeichnis & "images\nolines_plus.gif")
+            My.Resources.Buch.Save(Replace(Projektverzeichnis & "images\Buch.gif", "\", IO.Path.DirectorySeparatorChar))
+            My.Resources.Dokument2.Save(Replace(Projektverzeichnis & "images\Dokument2.gif", "\", IO.Path.DirectorySeparatorChar))
+            My.Resources.empty.Save(Replace(Projektverzeichnis & "images\empty.gif", "\", IO.Path.DirectorySeparatorChar))
+            My.Resources.Kapitel.Save(Replace(Projektverzeichnis & "images\Kapitel.gif", "\", IO.Path.DirectorySeparatorChar))
+            My.Resources.KapitelClosed.Save(Replace(Projektverzeichnis & "images\KapitelClosed.gif", "\", IO.Path.DirectorySeparatorChar))
+            My.Resources.nolines_minus.Save(Replace(Projektverzeichnis & "images\nolines_minus.gif", "\", IO.Path.DirectorySeparatorChar))
+            My.Resources.nolines_plus.Save(Replace(Projektverzeichnis & "images\nolines_plus.gif", "\", IO.Path.DirectorySeparatorChar))
 
             File.WriteAllText(Projektverzeichnis & "toc.css", My.Resources.toc, System.Text.Encoding.UTF8)         'Menü-gestaltung ...
             File.WriteAllText(Projektverzeichnis & "toc.js", My.Resources.toc1, System.Text.Encoding.UTF8)        'Menüscript
@@ -507,7 +507,7 @@ Partial Class frmExportieren
                 ' An empty directory name puts the frameset at the archive root, beside the folder
                 ' named temp that it refers to.
                 TempZip.AddFile(Projektverzeichnis & ".htm", "")
-                TempZip.AddDirectory(Projektverzeichnis, temp)
+                TempZip.AddDirectory(Projektverzeichnis, Mid(Projektverzeichnis, InStrRev(Projektverzeichnis, "\") + 1))
                 TempZip.Save(Projektverzeichnis & ".zip")
             End Using
 

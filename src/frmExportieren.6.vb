@@ -334,7 +334,7 @@ Partial Class frmExportieren
                 If idx > 0 Then
                     ' Only absolute drive paths are handled; relative paths and web addresses are
                     ' left as they are.
-                    If InStr(image, ":\") > 0 Then
+                    If InStr(image, ":\") > 0 Or IO.Path.IsPathRooted(image) Then
                         If My.Computer.FileSystem.FileExists(image) = True Then
                             ' img keeps its leading backslash, e.g. "\a.png", so it joins directly
                             ' to "images".
@@ -379,7 +379,7 @@ Partial Class frmExportieren
             image = Replace(image, "/", "\")
             idx = InStrRev(image, "\")
             If idx > 0 Then
-                If InStr(image, ":\") > 0 Then
+                If InStr(image, ":\") > 0 Or IO.Path.IsPathRooted(image) Then
                     If My.Computer.FileSystem.FileExists(image) = True Then
                         img = Mid(image, idx)
                         If My.Computer.FileSystem.FileExists(Pfad & "images" & img) = True Then
@@ -415,7 +415,7 @@ Partial Class frmExportieren
             image = Replace(image, "/", "\")
             idx = InStrRev(image, "\")
             If idx > 0 Then
-                If InStr(image, ":\") > 0 Then
+                If InStr(image, ":\") > 0 Or IO.Path.IsPathRooted(image) Then
                     If My.Computer.FileSystem.FileExists(image) = True Then
                         img = Mid(image, idx)
                         If My.Computer.FileSystem.FileExists(Pfad & "images" & img) = True Then
@@ -461,7 +461,7 @@ Partial Class frmExportieren
             image = Replace(image, "/", "\")
             idx = InStrRev(image, "\")
             If idx > 0 Then
-                If InStr(image, ":\") > 0 Then
+                If InStr(image, ":\") > 0 Or IO.Path.IsPathRooted(image) Then
                     If My.Computer.FileSystem.FileExists(image) = True Then
                         img = Mid(image, idx)
                         If My.Computer.FileSystem.FileExists(Pfad & "images" & img) = True Then

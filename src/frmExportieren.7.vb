@@ -49,7 +49,7 @@ Partial Class frmExportieren
                 If tpos2 > 0 Then
                     ' Only absolute drive paths are handled. Relative references stay as they are
                     ' and are not counted as missing.
-                    If InStr(tFileName1, ":\") > 0 Then
+                    If InStr(tFileName1, ":\") > 0 Or IO.Path.IsPathRooted(tFileName1) Then
                         If File.Exists(tFileName1) Then
                             ' tFileName2 keeps its leading backslash ("\a.png"), so Pfad must end
                             ' with "\" for the copy to land in Pfad\images.
@@ -89,7 +89,7 @@ Partial Class frmExportieren
             tFileName1 = Replace(tFileName1, "/", "\")
             tpos2 = InStrRev(tFileName1, "\")
             If tpos2 > 0 Then
-                If InStr(tFileName1, ":\") > 0 Then
+                If InStr(tFileName1, ":\") > 0 Or IO.Path.IsPathRooted(tFileName1) Then
                     If File.Exists(tFileName1) Then
                         tFileName2 = Mid(tFileName1, tpos2)
                         If Not File.Exists(Pfad & "images" & tFileName2) Then
@@ -120,7 +120,7 @@ Partial Class frmExportieren
             tFileName1 = Replace(tFileName1, "/", "\")
             tpos2 = InStrRev(tFileName1, "\")
             If tpos2 > 0 Then
-                If InStr(tFileName1, ":\") > 0 Then
+                If InStr(tFileName1, ":\") > 0 Or IO.Path.IsPathRooted(tFileName1) Then
                     If File.Exists(tFileName1) Then
                         tFileName2 = Mid(tFileName1, tpos2)
                         If Not File.Exists(Pfad & "images" & tFileName2) Then
@@ -164,7 +164,7 @@ Partial Class frmExportieren
             tFileName1 = Replace(tFileName1, "/", "\")
             tpos2 = InStrRev(tFileName1, "\")
             If tpos2 > 0 Then
-                If InStr(tFileName1, ":\") > 0 Then
+                If InStr(tFileName1, ":\") > 0 Or IO.Path.IsPathRooted(tFileName1) Then
                     If File.Exists(tFileName1) Then
                         tFileName2 = Mid(tFileName1, tpos2)
                         If Not File.Exists(Pfad & "images" & tFileName2) Then
