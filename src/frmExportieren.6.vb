@@ -255,6 +255,7 @@ Partial Class frmExportieren
             'ZIP erstellen
             datastream = ""
             Using zipFile As Ionic.Zip.ZipFile = New Ionic.Zip.ZipFile()
+                zipFile.EmitTimesInWindowsFormatWhenSaving = False
                 ' Only top-level files are listed here; META-INF and images are added as folders.
                 Dim Files() As String = Directory.GetFiles(Pfad.Substring(0, Pfad.Length - 1))
                 ' EPUB requires mimetype to be the first entry, stored uncompressed at the archive

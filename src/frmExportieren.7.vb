@@ -455,6 +455,7 @@ Partial Class frmExportieren
 
             ' Runs after the tag lowering; copies pictures and adds to PicNames and MissingPics.
             EpubText = PathChange2(EpubText, Pfad)
+            EpubText = Replace(EpubText, "\", "/")
 
             ' For e-book chapters, file links are removed rather than copied.
             EpubText = PathDelete(EpubText)
