@@ -11,6 +11,7 @@ Public Class ExportTests
     Public Sub New()
         AppHost.Start()
         Directory.CreateDirectory(Pics)
+        Directory.CreateDirectory(Out(""))
         Using b As New Drawing.Bitmap(4, 4)
             b.Save(Path.Combine(Pics, "bild.png"), Drawing.Imaging.ImageFormat.Png)
         End Using
@@ -60,11 +61,10 @@ Public Class ExportTests
         Dim Started = UiAsync(Sub() Window.ExportierenToolStripMenuItem.PerformClick())
         Dim Wizard = CType(WaitForm("frmExportieren"), frmExportieren)
         Ui(Sub()
-               Wizard.Controls("RadioButton" & Scope).Select()
                CType(Wizard.Controls("RadioButton" & Scope), RadioButton).Checked = True
                Wizard.WeiterButton.PerformClick()
                Wizard.DateiformatListe.SelectedItem = Wizard.DateiformatListe.Items.Cast(Of String)().First(Function(s) s.EndsWith(Format & ")"))
-               If Compiler IsNot Nothing Then Wizard.PfadundDatei.Text = Compiler
+               If Compiler IsNot Nothing Then Assert.False(Wizard.WeiterButton.Enabled) : Wizard.PfadundDatei.Text = Compiler
                Assert.True(Wizard.WeiterButton.Enabled)
                Wizard.WeiterButton.PerformClick()
                Wizard.PfadundDatei.Text = Path.Combine(Dir, "out") & "\" & Target
@@ -99,7 +99,6 @@ Public Class ExportTests
 
     <Fact>
     Public Sub BmePageOpensAgainWithItsTitle()
-        Directory.CreateDirectory(Out(""))
         Open(Standard(), "K000022")
         Export(1, "BME", "seite.bme")
         Assert.EndsWith("UTF-8", File.ReadAllText(Out("seite.bme")))
