@@ -255,6 +255,7 @@ Partial Class frmExportieren
             'ZIP erstellen
             datastream = ""
             Using zipFile As Ionic.Zip.ZipFile = New Ionic.Zip.ZipFile()
+                zipFile.EmitTimesInWindowsFormatWhenSaving = False
                 ' Only top-level files are listed here; META-INF and images are added as folders.
                 Dim Files() As String = Directory.GetFiles(Pfad.Substring(0, Pfad.Length - 1))
                 ' EPUB requires mimetype to be the first entry, stored uncompressed at the archive
@@ -334,7 +335,7 @@ Partial Class frmExportieren
                 If idx > 0 Then
                     ' Only absolute drive paths are handled; relative paths and web addresses are
                     ' left as they are.
-                    If InStr(image, ":\") > 0 Then
+                    If InStr(image, ":\") > 0 Or IO.Path.IsPathRooted(image) Then
                         If My.Computer.FileSystem.FileExists(image) = True Then
                             ' img keeps its leading backslash, e.g. "\a.png", so it joins directly
                             ' to "images".
@@ -379,7 +380,7 @@ Partial Class frmExportieren
             image = Replace(image, "/", "\")
             idx = InStrRev(image, "\")
             If idx > 0 Then
-                If InStr(image, ":\") > 0 Then
+                If InStr(image, ":\") > 0 Or IO.Path.IsPathRooted(image) Then
                     If My.Computer.FileSystem.FileExists(image) = True Then
                         img = Mid(image, idx)
                         If My.Computer.FileSystem.FileExists(Pfad & "images" & img) = True Then
@@ -415,7 +416,7 @@ Partial Class frmExportieren
             image = Replace(image, "/", "\")
             idx = InStrRev(image, "\")
             If idx > 0 Then
-                If InStr(image, ":\") > 0 Then
+                If InStr(image, ":\") > 0 Or IO.Path.IsPathRooted(image) Then
                     If My.Computer.FileSystem.FileExists(image) = True Then
                         img = Mid(image, idx)
                         If My.Computer.FileSystem.FileExists(Pfad & "images" & img) = True Then
@@ -461,7 +462,7 @@ Partial Class frmExportieren
             image = Replace(image, "/", "\")
             idx = InStrRev(image, "\")
             If idx > 0 Then
-                If InStr(image, ":\") > 0 Then
+                If InStr(image, ":\") > 0 Or IO.Path.IsPathRooted(image) Then
                     If My.Computer.FileSystem.FileExists(image) = True Then
                         img = Mid(image, idx)
                         If My.Computer.FileSystem.FileExists(Pfad & "images" & img) = True Then
