@@ -15,11 +15,11 @@ Namespace Global.CDO
             Dim Html As String = File.ReadAllText(Page)
             Dim Related As New MimeKit.MultipartRelated()
             Dim Root As New MimeKit.TextPart("html") With {.Text = Html}
-            Root.ContentLocation = New Uri(Url)
+            Root.ContentLocation = New Uri(Path.GetFullPath(Page.Replace("\", "/")))
             Related.Root = Root
             Dim Folder As String = Path.GetDirectoryName(Page.Replace("\", "/"))
             Dim Added As New List(Of String)
-            For Each m As Match In Regex.Matches(Html, "<img[^>]*?\ssrc\s*=\s*[""']?([^""' >]+)", RegexOptions.IgnoreCase)
+            For Each m As Match In Regex.Matches(Html, "(?:<img[^>]*?\ssrc|\sbackground)\s*=\s*[""']?([^""' >]+)", RegexOptions.IgnoreCase)
                 Dim Src As String = m.Groups(1).Value
                 Dim Picture As String = If(Path.IsPathRooted(Src) OrElse Src Like "?:*", Src, Path.Combine(Folder, Src))
                 If Src.StartsWith("file:///") Then Picture = Src.Substring(8)
