@@ -540,6 +540,7 @@ Partial Public Class frmMain
             ' Any DateiNeu value other than 0 and 1 loads the template with instructions.
             Try
                 If My.Computer.FileSystem.FileExists(PfadVorlagen & "E-Book (leer mit Anleitung).bme") Then
+                    Dateiname = "" : VPwt = New String(Chr(11), 20) ' the template is a new, unnamed book without password
                     LadeDatei(PfadVorlagen & "E-Book (leer mit Anleitung).bme", TreeView1)
                     ' Loading the template does not count as a change, and the title bar shows an
                     ' untitled file.

@@ -101,6 +101,8 @@ Partial Public Class frmMain
 
             'Toolbar updaten
             ToolStripButtonNewCap.Enabled = True
+            NurLesen = 0 ' a new book is never read-only, even after a read-only one
+            ToolStripButtonCut.Enabled = True : ToolStripButtonPaste.Enabled = True : ToolStripButtonNewDoc.Enabled = True : ToolStripButtonIntLinkCopy.Enabled = True
 
             ToolbarUpdate()
 

@@ -489,6 +489,7 @@ Partial Public Class frmMain
                         If Vordergrund = 1 Then TopMost = False
                         frmVPwt.ShowDialog()
                         If Vordergrund = 1 Then TopMost = True
+                        If VPwtAbbruch Then InitNeueBookMEDatei() ' else Dateiname names the cancelled file and Save overwrites it
                         If VPwtAbbruch Then Return
 
                         If VPwt = VP Then
