@@ -423,7 +423,7 @@ Partial Public Class frmMain
                 ' neues Format
                 SaveIt = False
             Else
-                strg = My.Computer.FileSystem.ReadAllText(file_name, System.Text.Encoding.Default)
+                strg = My.Computer.FileSystem.ReadAllText(file_name, System.Text.Encoding.GetEncoding(1252)) ' old files are ANSI (Windows-1252); Default is UTF-8 under Mono
                 strg = Replace(strg, "charset=ISO-8859-15"">", "charset=UTF-8"">", , , CompareMethod.Text)
                 strg = Replace(strg, "charset=windows-1252"">", "charset=UTF-8"">", , , CompareMethod.Text)
                 SaveIt = True

@@ -169,12 +169,12 @@ Public Class FileTests
         Dim eos As String = New String(Chr(11), 2)
         File.WriteAllText(FileName, "BookME40" & "03500" &
             "Einleitung" & vbTab & "K00000K00011" & Page & "Alt</body></html>" & eos &
-            "Kapitel Eins" & vbTab & "K00011K00022" & Page & "<a href=""bookme:{{0003}}"">Dokument</a></body></html>" & eos &
-            "Dokument Zwei" & vbTab & "K00022K00033" & Page & "Text</body></html>" & eos)
+            "Übersicht" & vbTab & "K00011K00022" & Page & "<a href=""bookme:{{0003}}"">Dokument</a></body></html>" & eos &
+            "Dokument Zwei" & vbTab & "K00022K00033" & Page & "Text</body></html>" & eos, Text.Encoding.GetEncoding(1252))
         Dim Started As IAsyncResult = Open(FileName)
         Assert.Contains("mit einer früheren Version von BookME erstellt", Answer())
         Finish(Started)
-        Assert.Equal({"K000022"}, Ui(Function() Window.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode)().Select(Function(n) n.Name).ToArray()))
+        Assert.Equal({"K000022", "Übersicht"}, Ui(Function() {Window.TreeView1.Nodes(0).Nodes(0).Name, Window.TreeView1.Nodes(0).Nodes(0).Text}))
         Assert.Equal("K000033", Ui(Function() Window.TreeView1.Nodes(0).Nodes(0).Nodes(0).Name))
         Assert.Contains("href=""bookme:{{00003}}""", RText(2))
         Assert.Contains("charset=UTF-8"">", RText(3))
