@@ -379,7 +379,6 @@ Errhandler:
             EditierenToolStripMenuItem.Enabled = False
         End If
 
-        ContextMenuStrip1.Show()
 
     End Sub
 

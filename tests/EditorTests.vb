@@ -1,0 +1,191 @@
+Imports System.Reflection
+Imports System.Drawing
+
+''' <summary>Editor jobs (issue 5): each test edits the root page through frmMain as a user does.</summary>
+<Collection("BookME")>
+Public Class EditorTests
+    Private Const Page As String = "<html>" & vbCrLf & "<head>" & vbCrLf & "<title>Alt</title>" & vbCrLf & "</head>" & vbCrLf &
+        "<body>" & vbCrLf & "<p>Hier Text eingeben...</p>" & vbCrLf & "<p>Ein Wort, ein wort, Wortlaut.</p>" & vbCrLf & "</body>" & vbCrLf & "</html>"
+
+    Public Sub New()
+        AppHost.Start()
+    End Sub
+
+    ''' <summary>Shows Html as the root page outside edit mode.</summary>
+    Private Sub Show(Optional Html As String = Page)
+        Ui(Sub()
+               If EditorActive Then Key(Keys.F5)
+               Window.TreeView1.SelectedNode = Window.TreeView1.Nodes(0)
+               RText(RTextPtr) = Html
+               Window.WebBrowser1.DocumentText = Html
+           End Sub)
+    End Sub
+
+    ''' <summary>Shows Html as the root page and starts the editor with F5.</summary>
+    Private Sub Edit(Optional Html As String = Page)
+        Show(Html)
+        Ui(Sub() Key(Keys.F5))
+    End Sub
+
+    ''' <summary>A key pressed in the page (the program reads it in WebBrowser1_PreviewKeyDown).</summary>
+    Private Shared Sub Key(Data As Keys)
+        GetType(Control).GetMethod("OnPreviewKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Window.WebBrowser1, {New PreviewKeyDownEventArgs(Data)})
+    End Sub
+
+    ''' <summary>Selects the first Text in the page (by the page's own text range).</summary>
+    Private Shared Sub Mark(Text As String)
+        Dim r = Window.WebBrowser1.Document.DomDocument.body.createTextRange()
+        r.findText(Text)
+        r.select()
+    End Sub
+
+    Private Shared Function Html() As String
+        Return Ui(Function() Window.WebBrowser1.DocumentText)
+    End Function
+
+    <Fact>
+    Public Sub EditModeStartsAndEndsByF5CtrlSAndContextMenu()
+        Show(Page.Replace("Ein Wort", "[Autor] [Datum] " & Chr(7)))
+        Ui(Sub() Key(Keys.F5))
+        Assert.True(Ui(Function() EditorActive AndAlso Window.WebBrowser1.Document.DomDocument.selection.createRange().text = "Hier Text eingeben..."))
+        Threading.Thread.Sleep(400)
+        Assert.True(Ui(Function() Window.ToolStripButtonBold.Enabled))
+        Ui(Sub() Key(Keys.Control Or Keys.S))
+        Assert.False(EditorActive)
+        Assert.True(SaveIt)
+        Assert.Contains("<title>Einleitung</title>", RText(RTextPtr))
+        Assert.Contains(Format(Now, "d. MMM yyyy"), RText(RTextPtr))
+        Assert.DoesNotContain("[Datum]", RText(RTextPtr))
+        Assert.DoesNotContain(ChrW(7).ToString, RText(RTextPtr))
+        Assert.False(Ui(Function() Window.ToolStripButtonBold.Enabled))
+        ' context menu "Editieren", then "Speichern"
+        Ui(Sub()
+               Window.ContextMenuStrip1.Show(Window.WebBrowser1, 10, 10)
+               Window.EditierenToolStripMenuItem.PerformClick()
+           End Sub)
+        Assert.True(EditorActive)
+        Ui(Sub()
+               Window.ContextMenuStrip1.Show(Window.WebBrowser1, 10, 10)
+               Window.ContextMenuStrip1.Close()
+           End Sub)
+        Assert.Equal("Speichern", Ui(Function() Window.EditierenToolStripMenuItem.Text))
+        Ui(Sub() Window.EditierenToolStripMenuItem.PerformClick())
+        Assert.False(EditorActive)
+    End Sub
+
+    ''' <summary>Answers the open colour dialog with Pick.</summary>
+    Private Shared Sub PickColor(Pick As Color)
+        Dim Dialog As Form = WaitForm("Color")
+        Ui(Sub()
+               AllControls(Dialog).OfType(Of Panel)().Last().BackColor = Pick
+               AllControls(Dialog).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+           End Sub)
+    End Sub
+
+    Private Shared Sub Click(Item As ToolStripItem, Optional Word As String = Nothing)
+        Ui(Sub()
+               If Word IsNot Nothing Then Mark(Word)
+               Item.PerformClick()
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FormattingButtonsBoxesColoursAndFontDialog()
+        Edit(Page.Replace("Ein Wort, ein wort, Wortlaut.", "Eins Zwei Drei Vier Fuenf Sechs Sieben Acht Neun Zehn Elf Zwoelf Dreizehn"))
+        Threading.Thread.Sleep(400)
+        Click(Window.ToolStripButtonBold, "Eins")
+        Click(Window.ToolStripButtonItalic, "Zwei")
+        Click(Window.ToolStripButtonUnderline, "Drei")
+        Click(Window.ToolStripButtonLeft, "Vier")
+        Click(Window.ToolStripButtonMiddle, "Fuenf")
+        Click(Window.ToolStripButtonRight, "Sechs")
+        Click(Window.ToolStripButtonIndent, "Sieben")
+        Assert.Contains("<blockquote>Sieben</blockquote>", Html)
+        Click(Window.ToolStripButtonUndent)
+        Click(Window.ToolStripButtonNumber, "Acht")
+        Click(Window.ToolStripButtonPoint, "Neun")
+        For Each Box As ToolStripComboBox In {Window.ToolStripComboBox1, Window.ToolStripComboBox2}
+            Ui(Sub()
+                   Mark(If(Box Is Window.ToolStripComboBox1, "Zehn", "Elf"))
+                   Box.SelectedIndex = 3
+                   GetType(ToolStripComboBox).GetMethod("OnDropDownClosed", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Box, {EventArgs.Empty})
+               End Sub)
+        Next
+        Ui(Sub() Mark("Zwoelf"))
+        Dim Step1 = UiAsync(Sub() Window.ToolStripButtonFontColor.PerformClick())
+        PickColor(Color.FromArgb(255, 0, 0))
+        Finish(Step1)
+        Dim Step2 = UiAsync(Sub() Window.ToolStripButtonBackground.PerformClick())
+        PickColor(Color.FromArgb(0, 255, 0))
+        Finish(Step2)
+        Ui(Sub() Mark("Dreizehn"))
+        Dim Step3 = UiAsync(Sub() Window.Schrift2ToolStripMenuItem1.PerformClick())
+        Dim Dialog As Form = WaitForm("Font")
+        Ui(Sub()
+               Dim Lists = AllControls(Dialog).OfType(Of ListBox)().ToList()
+               Lists(0).SelectedItem = "18"
+               Lists(1).SelectedIndex = 3
+               AllControls(Dialog).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+           End Sub)
+        Finish(Step3)
+        Dim Result As String = Html()
+        For Each Part In {"<b>Eins</b>", "<i>Zwei</i>", "<u>Drei</u>", "<div align=""left"">Vier</div>", "<div align=""center"">Fuenf</div>",
+                          "<div align=""right"">Sechs</div>", " Sieben ", "<ol>" & vbCrLf & "<li>Acht</li>", "<ul>" & vbCrLf & "<li>Neun</li>",
+                          "<font face=""" & FontNames(3) & """>Zehn</font>", "<font size=""4"">Elf</font>", "<font color=""#FF0000"">Zwoelf</font>",
+                          "<body bgcolor=""#00FF00"">", "<font size=""5"">Dreizehn</font>"}
+            Assert.Contains(Part, Result)
+        Next
+        Ui(Sub() Window.AllesMarkierenToolStripMenuItem.PerformClick())
+        Ui(Sub() Window.SchriftformatierungEntfernenToolStripMenuItem.PerformClick())
+        Assert.Contains(">Eins Zwei Drei <div", Html)
+    End Sub
+
+    ''' <summary>Answers the open file dialog titled Title with the file Name.</summary>
+    Private Shared Sub ChooseFile(Title As String, Name As String)
+        Dim Dialog As Form = WaitForm(Title)
+        Ui(Sub()
+               AllControls(Dialog).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Name
+               AllControls(Dialog).OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+           End Sub)
+    End Sub
+
+    ''' <summary>Opens frmHyperlink over the selected Word, lets Answer fill it and clicks OK.</summary>
+    Private Shared Sub Link(Word As String, Answer As Action(Of frmHyperlink))
+        Dim Started = UiAsync(Sub()
+                                  Mark(Word)
+                                  Window.ToolStripButtonHyperlink.PerformClick()
+                              End Sub)
+        Dim Dialog = CType(WaitForm("frmHyperlink"), frmHyperlink)
+        Answer(Dialog)
+        Ui(Sub() Dialog.OKButton.PerformClick())
+        Finish(Started)
+    End Sub
+
+    <Fact>
+    Public Sub HyperlinkDialogTypesAnchorFileAndRemoveLink()
+        Edit(Page.Replace("Ein Wort", "<A class=bmeAnchor name=bookme_anchor2>Ziel</A> Eins Zwei Drei"))
+        Link("Eins", Sub(d) Ui(Sub()
+                                   Assert.Equal("Ziel", d.ComboAnker.Text)
+                                   d.ComboTyp.SelectedIndex = 4
+                                   d.Dateiname.Text = "http://www.example.org"
+                               End Sub))
+        Link("Zwei", Sub(d) Assert.Equal(0, Ui(Function() d.ComboTyp.SelectedIndex)))
+        Dim Name As String = Path.Combine(AppHost.Folder, "Anhang.txt")
+        File.WriteAllText(Name, "x")
+        Link("Drei", Sub(d)
+                         Ui(Sub() d.ComboTyp.SelectedIndex = 1)
+                         Dim Browse = UiAsync(Sub() d.DurchsuchenButton.PerformClick())
+                         ChooseFile("Durchsuchen", Name)
+                         Finish(Browse)
+                     End Sub)
+        Dim Result As String = Html()
+        Assert.Contains("<a href=""http://www.example.org"">Eins</a>", Result)
+        Assert.Contains("<a href=""#bookme_anchor2"">Zwei</a>", Result)
+        Assert.Contains("<a href=""file://" & Name & """>Drei</a>", Result)
+        Ui(Sub()
+               Mark("Eins")
+               Window.HyperlinkEntfernenToolStripMenuItem.PerformClick()
+           End Sub)
+        Assert.Contains("</A> Eins <a", Html)
+    End Sub
+End Class
