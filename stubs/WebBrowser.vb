@@ -60,15 +60,16 @@ Namespace Global.System.Windows.Forms
             NewDocument("")
         End Sub
 
-        ' Replaces the page, as a load or Document.Write does, and reports it complete.
-        Friend Sub NewDocument(html As String)
+        ' Replaces the page, as a load or Document.Write does, and reports it complete; a Write
+        ' keeps the document and so its attached handlers.
+        Friend Sub NewDocument(html As String, Optional written As Boolean = False)
             Setting = True
             Box.Text = html
             Setting = False
             Shown = Me.Html
             UndoList.Clear()
             RedoList.Clear()
-            Doc = New HtmlDocument(Me)
+            If Not written Then Doc = New HtmlDocument(Me)
             _ReadyState = WebBrowserReadyState.Complete
             RaiseEvent DocumentCompleted(Me, New WebBrowserDocumentCompletedEventArgs(New Uri("about:blank")))
         End Sub
@@ -442,7 +443,7 @@ Namespace Global.System.Windows.Forms
         End Function
 
         Public Sub Write(text As String)
-            WB.NewDocument(WB.Html & text)
+            WB.NewDocument(WB.Html & text, True)
         End Sub
 
         Public Sub ExecCommand(command As String, showUI As Boolean, value As Object)
