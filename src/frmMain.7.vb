@@ -315,7 +315,7 @@ Partial Public Class frmMain
             ' The name is stamped only to the second, so two pastes within the same second get the
             ' same file name.
             filename = "B" + Format(Now, "yyyyMMdd") + Format(Now, "HHmmss") + ".jpg"
-            path = path & "\" & filename
+            path = path & IO.Path.DirectorySeparatorChar & filename
             ' The clipboard image passes through PictureBox3 to be saved as JPEG and is released
             ' straight after.
             PictureBox3.Image = Clipboard.GetImage
@@ -466,12 +466,12 @@ naechster1:
             ' The check is case-sensitive. Any other ending, including ".PNG", is saved as JPEG
             ' under the original name.
             If Strings.Right(fstr, 4) = ".png" Then
-                PictureBox3.Image.Save(pfad & "\" & fstr, System.Drawing.Imaging.ImageFormat.Png)
+                PictureBox3.Image.Save(pfad & IO.Path.DirectorySeparatorChar & fstr, System.Drawing.Imaging.ImageFormat.Png)
             Else
                 If Strings.Right(fstr, 4) = ".gif" Then
-                    PictureBox3.Image.Save(pfad & "\" & fstr, System.Drawing.Imaging.ImageFormat.Gif)
+                    PictureBox3.Image.Save(pfad & IO.Path.DirectorySeparatorChar & fstr, System.Drawing.Imaging.ImageFormat.Gif)
                 Else
-                    PictureBox3.Image.Save(pfad & "\" & fstr, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    PictureBox3.Image.Save(pfad & IO.Path.DirectorySeparatorChar & fstr, System.Drawing.Imaging.ImageFormat.Jpeg)
                 End If
             End If
             PictureBox3.Image = Nothing

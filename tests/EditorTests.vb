@@ -29,7 +29,12 @@ Public Class EditorTests
 
     ''' <summary>A key pressed in the page (the program reads it in WebBrowser1_PreviewKeyDown).</summary>
     Private Shared Sub Key(Data As Keys)
-        GetType(Control).GetMethod("OnPreviewKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Window.WebBrowser1, {New PreviewKeyDownEventArgs(Data)})
+        Raise(Window.WebBrowser1, "OnPreviewKeyDown", New PreviewKeyDownEventArgs(Data))
+    End Sub
+
+    ''' <summary>Raises an event of a control as its input does (its On... method).</summary>
+    Private Shared Sub Raise(Target As Object, Method As String, Args As EventArgs)
+        Target.GetType().GetMethod(Method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {Args})
     End Sub
 
     ''' <summary>Selects the first Text in the page (by the page's own text range).</summary>
@@ -108,7 +113,7 @@ Public Class EditorTests
             Ui(Sub()
                    Mark(If(Box Is Window.ToolStripComboBox1, "Zehn", "Elf"))
                    Box.SelectedIndex = 3
-                   GetType(ToolStripComboBox).GetMethod("OnDropDownClosed", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Box, {EventArgs.Empty})
+                   Raise(Box, "OnDropDownClosed", EventArgs.Empty)
                End Sub)
         Next
         Ui(Sub() Mark("Zwoelf"))
@@ -191,7 +196,7 @@ Public Class EditorTests
 
     ''' <summary>A left click in the page at the selection (the page raises its onclick there).</summary>
     Private Shared Sub ClickPage()
-        GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Window.WebBrowser1.Controls(0), {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        Raise(Window.WebBrowser1.Controls(0), "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
     End Sub
 
     <Fact>
@@ -229,7 +234,7 @@ Public Class EditorTests
                Window.TreeView1.SelectedNode = Window.TreeView1.Nodes(0)
                Key(Keys.F5)
                Mark("Ein Wort")
-               Clipboard.SetText("x")
+               Host.Clipboard.SetText("x")
                Window.ContextMenuStrip1.Show(Window.WebBrowser1, 10, 10)
                Window.InternenHyperlinkEinfügen2ToolStripMenuItem1.PerformClick()
                Key(Keys.F5)
@@ -249,5 +254,65 @@ Public Class EditorTests
                              End Sub)
         Assert.StartsWith("Der interne Hyperlink enthält keine gültige Adresse.", Answer())
         Finish(Follow)
+    End Sub
+
+    <Fact>
+    Public Sub AnchorLineTableAndPictures()
+        For Each Old In Directory.GetFiles(AppHost.Folder, "B*.jpg")
+            File.Delete(Old)
+        Next
+        Edit()
+        Dim NoSelection = UiAsync(Sub()
+                                      Dim r = Window.WebBrowser1.Document.DomDocument.selection.createRange()
+                                      r.collapse()
+                                      r.select()
+                                      Window.AnkerToolStripMenuItem.PerformClick()
+                                  End Sub)
+        Assert.Equal("Sie müssen zuerst einen Text markieren.", Answer())
+        Finish(NoSelection)
+        Click(Window.AnkerToolStripMenuItem, "Wortlaut")
+        Click(Window.ToolStripButtonLine)
+        Dim Table = UiAsync(Sub() Window.ToolStripButtonTable.PerformClick())
+        Dim d = CType(WaitForm("frmTabelle"), frmTabelleEinfügen)
+        Dim Colour = UiAsync(Sub()
+                                 d.Zeilen.Text = "2"
+                                 d.Spalten.Text = "2"
+                                 d.Überschrift.Text = "Kopf"
+                                 d.BreiteCheck.Checked = True
+                                 d.RadioButton2.Checked = True
+                                 d.AusrichtungCombo.SelectedIndex = 2
+                                 Raise(d.Rahmenfarbe, "OnClick", EventArgs.Empty)
+                             End Sub)
+        PickColor(Color.FromArgb(0, 0, 255))
+        Finish(Colour)
+        Ui(Sub() d.OkButton.PerformClick())
+        Finish(Table)
+        Dim Picture As String = Path.Combine(AppHost.Folder, "Bild.png")
+        Dim Inserting = UiAsync(Sub()
+                                    Call New Bitmap(4, 4).Save(Picture)
+                                    Window.ToolStripButtonPic.PerformClick()
+                                End Sub)
+        ChooseFile("Bild einfügen", Picture)
+        Finish(Inserting)
+        Ui(Sub()
+               PutPicture()
+               Key(Keys.Control Or Keys.V)
+               PutPicture()
+               Window.EinfügenToolStripMenuItem1.PerformClick()
+           End Sub)
+        Dim Result As String = Html()
+        Assert.Contains("<A class=bmeAnchor name=bookme_anchor2>Wortlaut</A><hr noshade size=1>", Result)
+        Assert.Contains("<table style=""font-size:10pt; border:1px solid #0000FF; border-collapse:collapse;"" width=99% align=right", Result)
+        Assert.Contains("<thead><tr><th colspan=2>Kopf</th></tr></thead><tbody><tr><td style=""font-size:10pt; border:1px solid #0000FF"">&nbsp;Hier Text eingeben...</td><td", Result)
+        Assert.Contains("<img src=""file://" & Picture & """>", Result)
+        Dim Pasted As String() = Directory.GetFiles(AppHost.Folder, "B*.jpg")
+        Assert.Equal(2, Pasted.Sum(Function(f) Split(Result, "<img src=""" & f & """ border=""0"" >").Length - 1))
+    End Sub
+
+    Private Shared ReadOnly Host As New Microsoft.VisualBasic.Devices.Computer
+
+    ''' <summary>Puts a picture on the clipboard (under Mono the program's Clipboard stand-in holds it).</summary>
+    Private Shared Sub PutPicture()
+        Window.GetType().Assembly.GetType("System.Windows.Forms.Clipboard").GetMethod("SetImage").Invoke(Nothing, {New Bitmap(4, 4)})
     End Sub
 End Class
