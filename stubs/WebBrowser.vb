@@ -13,7 +13,7 @@ Namespace Global.System.Windows.Forms
         Private Doc As HtmlDocument
         Private CachedHtml As String, CachedTags As List(Of Global.System.Text.RegularExpressions.Match)
         Private ReadOnly UndoList As New List(Of String), RedoList As New List(Of String)
-        Private Shown As String = "", Typed As Date, Setting As Boolean
+        Private Shown As String = "", FindWhat As String = "", Typed As Date, Setting As Boolean
         Private PrintText As String, PrintPos As Integer
         Friend LastEvent As HtmlDomEvent
         Public Event DocumentCompleted As WebBrowserDocumentCompletedEventHandler
@@ -93,6 +93,21 @@ Namespace Global.System.Windows.Forms
 
         Private Sub Box_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles Box.PreviewKeyDown
             OnPreviewKeyDown(e)
+        End Sub
+
+        ' Ctrl+F: the engine's find dialog, plainly an input box; each OK selects the next hit after
+        ' the selection (from the body's start again at the end), Abbrechen ends it.
+        Private Sub Box_KeyDown(sender As Object, e As KeyEventArgs) Handles Box.KeyDown
+            If Not (e.Control AndAlso e.KeyCode = Keys.F) Then Return
+            e.SuppressKeyPress = True
+            Do
+                FindWhat = Microsoft.VisualBasic.InputBox("Suchen nach:", "Suchen", FindWhat)
+                If FindWhat = "" Then Return
+                Dim r As New HtmlTextRange(Me, Box.SelectionStart + SelLength, 0)
+                If Not r.findText(FindWhat) Then r = Doc.Body.CreateTextRange()
+                If r.findText(FindWhat) Then r.select()
+                Box.ScrollToCaret()
+            Loop
         End Sub
 
         Private Sub Box_MouseUp(sender As Object, e As MouseEventArgs) Handles Box.MouseUp
