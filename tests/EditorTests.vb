@@ -372,4 +372,40 @@ Public Class EditorTests
         Ui(Sub() AllControls(Dialog).OfType(Of Button)().First(Function(b) b.Text = "Cancel").PerformClick())
         Finish(Finding)
     End Sub
+
+    <Fact>
+    Public Sub SearchAndReplaceDialog()
+        Edit()
+        Dim Started = UiAsync(Sub() Window.SuchenUndErsetzenToolStripMenuItem.PerformClick())
+        Dim d = CType(WaitForm("frmSuchenErsetzen"), frmSuchenErsetzen)
+        Ui(Sub()
+               d.Text1.Text = "wort"
+               d.Text2.Text = "Satz"
+               d.SuchenButton.PerformClick()
+           End Sub)
+        Assert.Equal("Wort", Ui(Function() Window.WebBrowser1.Document.DomDocument.selection.createRange().text))
+        Ui(Sub() d.ErsetzenButton.PerformClick())
+        Assert.Contains("<p>Ein Satz, ein wort, Wortlaut.</p>", Html)
+        Dim Searching = UiAsync(Sub()
+                                    Raise(d.Check2, "OnClick", EventArgs.Empty)
+                                    d.Text1.Text = "WORT"
+                                    d.SuchenButton.PerformClick()
+                                End Sub)
+        Assert.Equal("Der Suchvorgang ist abgeschlossen.", Answer())
+        Finish(Searching)
+        Dim Replacing = UiAsync(Sub()
+                                    Raise(d.Check2, "OnClick", EventArgs.Empty)
+                                    Raise(d.Check1, "OnClick", EventArgs.Empty)
+                                    d.Text1.Text = "wort"
+                                    d.AlleButton.PerformClick()
+                                End Sub)
+        Assert.Equal("Das Ersetzen ist abgeschlossen.", Answer())
+        Finish(Replacing)
+        Ui(Sub()
+               Raise(d.Check1, "OnClick", EventArgs.Empty)
+               Raise(d.Text1, "OnKeyDown", New KeyEventArgs(Keys.Escape))
+           End Sub)
+        Finish(Started)
+        Assert.Contains("<p>Ein Satz, ein Satz, Wortlaut.</p>", RText(RTextPtr))
+    End Sub
 End Class
