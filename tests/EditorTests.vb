@@ -408,4 +408,64 @@ Public Class EditorTests
         Finish(Started)
         Assert.Contains("<p>Ein Satz, ein Satz, Wortlaut.</p>", RText(RTextPtr))
     End Sub
+
+    ''' <summary>Serves Count requests on a loopback port: a 4x4 picture for each path but /missing.png.</summary>
+    Private Shared Function Serve(Count As Integer) As String
+        Dim Free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        Free.Start()
+        Dim Address As String = "127.0.0.1:" & CType(Free.LocalEndpoint, Net.IPEndPoint).Port
+        Free.Stop()
+        Dim Listener As New Net.HttpListener
+        Listener.Prefixes.Add("http://" & Address & "/")
+        Listener.Start()
+        Threading.Tasks.Task.Run(Sub()
+                                     For i As Integer = 1 To Count
+                                         Dim Context = Listener.GetContext()
+                                         If Context.Request.Url.AbsolutePath = "/missing.png" Then
+                                             Context.Response.StatusCode = 404
+                                         Else
+                                             Dim Picture As New MemoryStream
+                                             Call New Bitmap(4, 4).Save(Picture, Imaging.ImageFormat.Png)
+                                             Context.Response.ContentLength64 = Picture.Length
+                                             Context.Response.OutputStream.Write(Picture.ToArray(), 0, CInt(Picture.Length))
+                                         End If
+                                         Context.Response.Close()
+                                     Next
+                                     Listener.Stop()
+                                 End Sub)
+        Return Address
+    End Function
+
+    ''' <summary>Datei > Importieren with the file Name; True when the file dialog was reached.</summary>
+    Private Shared Function Import(Name As String, Content As String) As IAsyncResult
+        File.WriteAllText(Name, Content)
+        Dim Started = UiAsync(Sub() Window.ImportierenToolStripMenuItem.PerformClick())
+        Answer("Yes")
+        ChooseFile("Importieren", Name)
+        Return Started
+    End Function
+
+    <Fact>
+    Public Sub ImportRefusesOrReplacesThePageAndFetchesPictures()
+        Edit()
+        Dim Refused = Import(Path.Combine(AppHost.Folder, "Ohne.htm"), "<p>nur Text</p>")
+        Assert.StartsWith("Die Datei enthält keine <html> und <body>-Instruktionen", Answer())
+        Finish(Refused)
+        Refused = Import(Path.Combine(AppHost.Folder, "Rahmen.htm"), "<html><body><iframe src=""x.htm""></iframe></body></html>")
+        Assert.StartsWith("Die Datei enthält die unzulässige HTML-Instruktion <iframe>", Answer())
+        Finish(Refused)
+        Assert.Equal(Page, Html)
+        File.Delete(Path.Combine(AppHost.Folder, "bild.png"))
+        Dim Address As String = Serve(1)
+        Dim Started = Import(Path.Combine(AppHost.Folder, "Import.htm"), "<html><head><title>[Titel]</title></head><body><p>[Jahr]</p><img src=""bilder/bild.png""></body></html>")
+        Dim Asked = WaitForm("frmWebAdresse")
+        Ui(Sub()
+               AllControls(Asked).OfType(Of TextBox)().First().Text = Address
+               AllControls(Asked).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+           End Sub)
+        Finish(Started)
+        Assert.Equal("<html><head><title>Einleitung</title></head><body><p>" & Year(Now) & "</p><img src=""file://" & AppHost.Folder & "/bild.png""></body></html>", Html)
+        Assert.Equal(Html, RText(RTextPtr))
+        Assert.True(File.Exists(Path.Combine(AppHost.Folder, "bild.png")))
+    End Sub
 End Class
