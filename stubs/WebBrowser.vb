@@ -366,9 +366,12 @@ Namespace Global.System.Windows.Forms
         End Sub
 
         Public Sub ShowPrintPreviewDialog()
+            ' Mono's preview keeps its own print controller on the document; printing needs it back.
+            Dim Controller As Printing.PrintController = PrintDoc.PrintController
             Using d As New PrintPreviewDialog With {.Document = PrintDoc}
                 d.ShowDialog(Me)
             End Using
+            PrintDoc.PrintController = Controller
         End Sub
 
         Private Sub PrintDoc_BeginPrint(sender As Object, e As Printing.PrintEventArgs) Handles PrintDoc.BeginPrint

@@ -468,4 +468,40 @@ Public Class EditorTests
         Assert.Equal(Html, RText(RTextPtr))
         Assert.True(File.Exists(Path.Combine(AppHost.Folder, "bild.png")))
     End Sub
+
+    <Fact>
+    Public Sub PageSetupPreviewAndPrint()
+        Show()
+        Dim Setup = UiAsync(Sub() Window.SeiteEinrichtenToolStripMenuItem.PerformClick())
+        Dim Dialog As Form = WaitForm("Page Setup")
+        Ui(Sub()
+               For Each Margin In AllControls(Dialog).OfType(Of TextBox)()
+                   Margin.Text = "10"
+               Next
+               AllControls(Dialog).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+           End Sub)
+        Finish(Setup)
+        Dim Preview = UiAsync(Sub() Window.DruckvorschauToolStripMenuItem.PerformClick())
+        Dim Shown = CType(WaitForm("PrintPreviewDialog"), PrintPreviewDialog)
+        Threading.Thread.Sleep(500)
+        Assert.Equal("Einleitung", Ui(Function() Shown.Document.DocumentName))
+        Assert.Equal(39, Ui(Function() Shown.Document.DefaultPageSettings.Margins.Left))
+        Ui(Sub() Shown.Close())
+        Finish(Preview)
+        Dim Jobs As Integer = PrintJobs()
+        Dim Printing = UiAsync(Sub() Window.ToolStripButtonPrint.PerformClick())
+        Dialog = WaitForm("Print")
+        Ui(Sub() AllControls(Dialog).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
+        Finish(Printing)
+        Assert.Contains("<title>Einleitung</title>", Html)
+        Assert.Equal(Jobs + 1, PrintJobs())
+    End Sub
+
+    ''' <summary>The number of jobs the printer got (.ci/run sets up the printer "BookME").</summary>
+    Private Shared Function PrintJobs() As Integer
+        Dim Lpstat = Process.Start(New ProcessStartInfo("lpstat", "-W all -o BookME") With {.RedirectStandardOutput = True, .UseShellExecute = False})
+        Dim Lines As String = Lpstat.StandardOutput.ReadToEnd()
+        Lpstat.WaitForExit()
+        Return Lines.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
+    End Function
 End Class
