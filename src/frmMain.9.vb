@@ -107,7 +107,7 @@ Errhandler:
         WiederholenToolStripMenuItem.Enabled = True
 
         If InStr(RText(RTextPtr).ToLower, "css>a.bmeanchor") = 0 Then
-            RText(RTextPtr) = Replace(RText(RTextPtr), "</HEAD>", "<STYLE type=text/css>a.bmeAnchor { background-color:#4682b4; color:white; }</STYLE>" & vbCrLf & "</HEAD>", 1, 1)
+            RText(RTextPtr) = Replace(RText(RTextPtr), "</HEAD>", "<STYLE type=text/css>a.bmeAnchor { background-color:#4682b4; color:white; }</STYLE>" & vbCrLf & "</HEAD>", 1, 1, CompareMethod.Text)
         End If
 
         WebBrowser1.Document.OpenNew(True)

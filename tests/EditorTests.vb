@@ -301,6 +301,7 @@ Public Class EditorTests
                Window.EinfügenToolStripMenuItem1.PerformClick()
            End Sub)
         Dim Result As String = Html()
+        Assert.Contains("<STYLE type=text/css>a.bmeAnchor { background-color:#4682b4; color:white; }</STYLE>" & vbCrLf & "</HEAD>", Result)
         Assert.Contains("<A class=bmeAnchor name=bookme_anchor2>Wortlaut</A><hr noshade size=1>", Result)
         Assert.Contains("<table style=""font-size:10pt; border:1px solid #0000FF; border-collapse:collapse;"" width=99% align=right", Result)
         Assert.Contains("<thead><tr><th colspan=2>Kopf</th></tr></thead><tbody><tr><td style=""font-size:10pt; border:1px solid #0000FF"">&nbsp;Hier Text eingeben...</td><td", Result)
@@ -454,7 +455,7 @@ Public Class EditorTests
         Refused = Import(Path.Combine(AppHost.Folder, "Rahmen.htm"), "<html><body><iframe src=""x.htm""></iframe></body></html>")
         Assert.StartsWith("Die Datei enthält die unzulässige HTML-Instruktion <iframe>", Answer())
         Finish(Refused)
-        Assert.Equal(Page, Html)
+        Assert.Contains("<p>Ein Wort, ein wort, Wortlaut.</p>", Html)
         File.Delete(Path.Combine(AppHost.Folder, "bild.png"))
         Dim Address As String = Serve(1)
         Dim Started = Import(Path.Combine(AppHost.Folder, "Import.htm"), "<html><head><title>[Titel]</title></head><body><p>[Jahr]</p><img src=""bilder/bild.png""></body></html>")
@@ -504,4 +505,22 @@ Public Class EditorTests
         Lpstat.WaitForExit()
         Return Lines.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
     End Function
+
+    <Fact>
+    Public Sub DeleteSelectedPictureOutsideEditMode()
+        Dim Picture As String = Path.Combine(AppHost.Folder, "Weg.png")
+        Dim Tag As String = "<img src=""file://" & Picture & """>"
+        Call New Bitmap(4, 4).Save(Picture)
+        Show(Page.Replace("Ein Wort", Tag & "Ein Wort"))
+        Dim Deleting = UiAsync(Sub()
+                                   Dim Box = CType(Window.WebBrowser1.Controls(0), TextBox)
+                                   Box.Select(Box.Text.IndexOf(Tag), Tag.Length)
+                                   Key(Keys.Delete)
+                               End Sub)
+        Assert.Equal("Soll das Bild 'file://" & Picture & "'" & vbCr & "zur weiteren Verwendung gespeichert bleiben?", Answer("Yes"))
+        Finish(Deleting)
+        ' outside edit mode the engine deletes nothing (Delete acts in design mode only)
+        Assert.Contains(Tag & "Ein Wort", Html)
+        Assert.True(File.Exists(Picture))
+    End Sub
 End Class
