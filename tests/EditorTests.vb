@@ -7,6 +7,8 @@ Public Class EditorTests
     Private Const Page As String = "<html>" & vbCrLf & "<head>" & vbCrLf & "<title>Alt</title>" & vbCrLf & "</head>" & vbCrLf &
         "<body>" & vbCrLf & "<p>Hier Text eingeben...</p>" & vbCrLf & "<p>Ein Wort, ein wort, Wortlaut.</p>" & vbCrLf & "</body>" & vbCrLf & "</html>"
 
+    Private Shared ReadOnly Host As New Microsoft.VisualBasic.Devices.Computer
+
     Public Sub New()
         AppHost.Start()
     End Sub
@@ -44,6 +46,13 @@ Public Class EditorTests
         r.select()
     End Sub
 
+    ''' <summary>Leaves the caret at the start of the selection, nothing selected.</summary>
+    Private Shared Sub Caret()
+        Dim r = Window.WebBrowser1.Document.DomDocument.selection.createRange()
+        r.collapse()
+        r.select()
+    End Sub
+
     Private Shared Function Html() As String
         Return Ui(Function() Window.WebBrowser1.DocumentText)
     End Function
@@ -51,14 +60,19 @@ Public Class EditorTests
     <Fact>
     Public Sub EditModeStartsAndEndsByF5CtrlSAndContextMenu()
         Show(Page.Replace("Ein Wort", "[Autor] [Datum] " & Chr(7)))
-        Ui(Sub() Key(Keys.F5))
+        Ui(Sub()
+               Window.TreeView1.Focus()
+               Raise(Window.TreeView1, "OnKeyUp", New KeyEventArgs(Keys.F5))
+           End Sub)
         Assert.True(Ui(Function() EditorActive AndAlso Window.WebBrowser1.Document.DomDocument.selection.createRange().text = "Hier Text eingeben..."))
         Threading.Thread.Sleep(400)
-        Assert.True(Ui(Function() Window.ToolStripButtonBold.Enabled))
+        Assert.True(Ui(Function() Window.ToolStripButtonBold.Enabled AndAlso Window.ToolStripButtonHyperlink.Enabled))
+        Ui(AddressOf Caret)
+        Threading.Thread.Sleep(400)
+        Assert.False(Ui(Function() Window.ToolStripButtonHyperlink.Enabled))
         Ui(Sub() Key(Keys.Control Or Keys.S))
         Assert.False(EditorActive)
         Assert.True(SaveIt)
-        Assert.Contains("<title>Einleitung</title>", RText(RTextPtr))
         Assert.Contains(Format(Now, "d. MMM yyyy"), RText(RTextPtr))
         Assert.DoesNotContain("[Datum]", RText(RTextPtr))
         Assert.DoesNotContain(ChrW(7).ToString, RText(RTextPtr))
@@ -263,9 +277,7 @@ Public Class EditorTests
         Next
         Edit()
         Dim NoSelection = UiAsync(Sub()
-                                      Dim r = Window.WebBrowser1.Document.DomDocument.selection.createRange()
-                                      r.collapse()
-                                      r.select()
+                                      Caret()
                                       Window.AnkerToolStripMenuItem.PerformClick()
                                   End Sub)
         Assert.Equal("Sie müssen zuerst einen Text markieren.", Answer())
@@ -309,8 +321,6 @@ Public Class EditorTests
         Dim Pasted As String() = Directory.GetFiles(AppHost.Folder, "B*.jpg")
         Assert.Equal(2, Pasted.Sum(Function(f) Split(Result, "<img src=""" & f & """ border=""0"" >").Length - 1))
     End Sub
-
-    Private Shared ReadOnly Host As New Microsoft.VisualBasic.Devices.Computer
 
     ''' <summary>Puts a picture on the clipboard (under Mono the program's Clipboard stand-in holds it).</summary>
     Private Shared Sub PutPicture()
@@ -437,7 +447,7 @@ Public Class EditorTests
         Return Address
     End Function
 
-    ''' <summary>Datei > Importieren with the file Name; True when the file dialog was reached.</summary>
+    ''' <summary>Datei > Importieren of a file Name holding Content, confirming the overwrite question.</summary>
     Private Shared Function Import(Name As String, Content As String) As IAsyncResult
         File.WriteAllText(Name, Content)
         Dim Started = UiAsync(Sub() Window.ImportierenToolStripMenuItem.PerformClick())
@@ -522,5 +532,35 @@ Public Class EditorTests
         ' outside edit mode the engine deletes nothing (Delete acts in design mode only)
         Assert.Contains(Tag & "Ein Wort", Html)
         Assert.True(File.Exists(Picture))
+    End Sub
+
+    <Fact>
+    Public Sub PicLinkCheckRewritesOnlyFetchableSources()
+        Dim Address As String = Serve(2)
+        Dim Pictures As String = "<img src=""http://" & Address & "/a.gif""><img src=""file:///x.png""><img src=""C:\x.png""><img src="""">" &
+            "<img src=""http://" & Address & "/missing.png""><img src=""rel.png""><img src=""http://" & Address & "/b.png"">"
+        Edit()
+        Dim Pasting = UiAsync(Sub()
+                                  Host.Clipboard.SetText(Pictures)
+                                  Key(Keys.Control Or Keys.V)
+                              End Sub)
+        Ui(Sub() WaitForm("frmWebAdresse").CancelButton.PerformClick())
+        Assert.StartsWith("1 Bild(er) konnte(n) nicht lokal gespeichert werden!", Answer())
+        Finish(Pasting)
+        Assert.Contains(Pictures.Replace("http://" & Address & "/a.gif", "file://" & AppHost.Folder & "/a.gif"), Html)
+        Assert.Equal("GIF", System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(Path.Combine(AppHost.Folder, "a.gif")), 0, 3))
+    End Sub
+
+    <Fact>
+    Public Sub StoringFillsVariablesAndTitle()
+        Autor = "Frida"
+        Edit("<html><head><title></title><meta content=""text/html; charset=ISO-8859-15""></head><body><p>[Autor] [Zeit] [Jahr]</p>" &
+             "<a href=""http://a.example"">a</a><a href=""http://b.example"" target=_top>b</a><p id=BME_Changed>alt</p>[Datum]</body></html>")
+        Ui(Sub() Key(Keys.Control Or Keys.S))
+        Dim Stored As String = RText(RTextPtr)
+        Autor = ""
+        Assert.StartsWith("<html><head><title>Einleitung</title><meta content=""text/html; charset=UTF-8"">", Stored)
+        Assert.Matches("<p>Frida \d\d:\d\d:\d\d " & Year(Now) & "</p><a href=""http://a.example"" target=_blank>a</a><a href=""http://b.example"" target=_top>b</a>" &
+                       "<p id=BME_Changed>" & Format(Now, "dd.MM.yyyy") & " \d\d:\d\d:\d\d</p>" & Format(Now, "dd.MM.yyyy") & "</body>", Stored)
     End Sub
 End Class
