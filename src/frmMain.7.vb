@@ -305,7 +305,7 @@ Partial Public Class frmMain
         ' PfadBilder is expected to end in one separator character, which is dropped to get the
         ' folder. Here this runs outside the Try, so an empty PfadBilder raises an error to the
         ' caller.
-        path = Strings.Left(PfadBilder, Len(PfadBilder) - 1)
+        path = Replace(Strings.Left(PfadBilder, Len(PfadBilder) - 1), "\", IO.Path.DirectorySeparatorChar)
         Try
             Dim fs = My.Computer.FileSystem
             If fs.DirectoryExists(path) = False Then
@@ -446,7 +446,7 @@ naechster1:
         tstr = Trim(LinkAddress)
         Try
             Dim SplitWebAdress() As String
-            pfad = Strings.Left(PfadBilder, Len(PfadBilder) - 1)
+            pfad = Replace(Strings.Left(PfadBilder, Len(PfadBilder) - 1), "\", IO.Path.DirectorySeparatorChar)
             Dim fs = My.Computer.FileSystem
             If fs.DirectoryExists(pfad) = False Then
                 MsgBox("Folgendes Verzeichnis wird für das Speichern von Bildern angelegt:" & vbNewLine & vbNewLine & pfad, MsgBoxStyle.Information, "Hinweis")
