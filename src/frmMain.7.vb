@@ -305,7 +305,7 @@ Partial Public Class frmMain
         ' PfadBilder is expected to end in one separator character, which is dropped to get the
         ' folder. Here this runs outside the Try, so an empty PfadBilder raises an error to the
         ' caller.
-        path = Strings.Left(PfadBilder, Len(PfadBilder) - 1)
+        path = Replace(Strings.Left(PfadBilder, Len(PfadBilder) - 1), "\", IO.Path.DirectorySeparatorChar)
         Try
             Dim fs = My.Computer.FileSystem
             If fs.DirectoryExists(path) = False Then
@@ -315,7 +315,7 @@ Partial Public Class frmMain
             ' The name is stamped only to the second, so two pastes within the same second get the
             ' same file name.
             filename = "B" + Format(Now, "yyyyMMdd") + Format(Now, "HHmmss") + ".jpg"
-            path = path & "\" & filename
+            path = path & IO.Path.DirectorySeparatorChar & filename
             ' The clipboard image passes through PictureBox3 to be saved as JPEG and is released
             ' straight after.
             PictureBox3.Image = Clipboard.GetImage
@@ -446,7 +446,7 @@ naechster1:
         tstr = Trim(LinkAddress)
         Try
             Dim SplitWebAdress() As String
-            pfad = Strings.Left(PfadBilder, Len(PfadBilder) - 1)
+            pfad = Replace(Strings.Left(PfadBilder, Len(PfadBilder) - 1), "\", IO.Path.DirectorySeparatorChar)
             Dim fs = My.Computer.FileSystem
             If fs.DirectoryExists(pfad) = False Then
                 MsgBox("Folgendes Verzeichnis wird für das Speichern von Bildern angelegt:" & vbNewLine & vbNewLine & pfad, MsgBoxStyle.Information, "Hinweis")
@@ -466,12 +466,12 @@ naechster1:
             ' The check is case-sensitive. Any other ending, including ".PNG", is saved as JPEG
             ' under the original name.
             If Strings.Right(fstr, 4) = ".png" Then
-                PictureBox3.Image.Save(pfad & "\" & fstr, System.Drawing.Imaging.ImageFormat.Png)
+                PictureBox3.Image.Save(pfad & IO.Path.DirectorySeparatorChar & fstr, System.Drawing.Imaging.ImageFormat.Png)
             Else
                 If Strings.Right(fstr, 4) = ".gif" Then
-                    PictureBox3.Image.Save(pfad & "\" & fstr, System.Drawing.Imaging.ImageFormat.Gif)
+                    PictureBox3.Image.Save(pfad & IO.Path.DirectorySeparatorChar & fstr, System.Drawing.Imaging.ImageFormat.Gif)
                 Else
-                    PictureBox3.Image.Save(pfad & "\" & fstr, System.Drawing.Imaging.ImageFormat.Jpeg)
+                    PictureBox3.Image.Save(pfad & IO.Path.DirectorySeparatorChar & fstr, System.Drawing.Imaging.ImageFormat.Jpeg)
                 End If
             End If
             PictureBox3.Image = Nothing
