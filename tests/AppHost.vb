@@ -24,6 +24,7 @@ Public Module AppHost
         SyncLock Folder
             If Window IsNot Nothing Then Return
             Directory.CreateDirectory(Folder)
+            ForgetFileDialogs()
             File.WriteAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "App", "AppInfo", "BookME4Portable.cfg"),
                 "Diese Datei darf nur vom Administrator geändert werden!" & vbCrLf &
                 "[PfadVorlagen]=" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "BookME", "Formatvorlagen") & "/" & vbCrLf &
@@ -38,13 +39,37 @@ Public Module AppHost
         End SyncLock
     End Sub
 
+    ''' <summary>Gives a test a new, unchanged book, as Datei > Neu > BookME-Standard makes it.</summary>
+    Public Sub NewBook()
+        Ui(Sub()
+               GetType(frmMain).GetMethod("RTextUpdate", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Window, Nothing)
+               SaveIt = False
+           End Sub)
+        Dim Started As IAsyncResult = UiAsync(Sub() Window.NeuToolStripMenuItem.PerformClick())
+        Dim Dialog As frmNeu = CType(WaitForm("frmNeu"), frmNeu)
+        Ui(Sub() Dialog.ButtonBookME.PerformClick())
+        Finish(Started)
+    End Sub
+
+    ''' <summary>Mono's file dialogs start from their remembered folder and names, and hang where a backslash
+    ''' name (as the file tests give) left them: a new dialog starts without them.</summary>
+    Public Sub ForgetFileDialogs()
+        GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("RemoveClass").Invoke(Nothing, {"FileDialog"})
+    End Sub
+
     ''' <summary>Runs a step on the program's thread and waits for it.</summary>
     Public Sub Ui(Action As Action)
-        Window.Invoke(Action)
+        Ui(Function()
+               Action()
+               Return True
+           End Function)
     End Sub
 
     Public Function Ui(Of T)(Func As Func(Of T)) As T
-        Return CType(Window.Invoke(Func), T)
+        If Not Window.InvokeRequired Then Return Func()
+        Dim Started As IAsyncResult = Window.BeginInvoke(Func)
+        If Not Started.AsyncWaitHandle.WaitOne(60000) Then Throw New TimeoutException("step did not end")
+        Return CType(Window.EndInvoke(Started), T)
     End Function
 
     ''' <summary>Starts a step that opens a modal dialog; the test answers it with Answer.</summary>

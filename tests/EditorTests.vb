@@ -11,6 +11,11 @@ Public Class EditorTests
 
     Public Sub New()
         AppHost.Start()
+        NewBook()
+        Ui(Sub()
+               ForgetFileDialogs()
+               Window.OpenFileDialog1 = New OpenFileDialog()
+           End Sub)
     End Sub
 
     ''' <summary>Shows Html as the root page outside edit mode.</summary>
@@ -163,8 +168,10 @@ Public Class EditorTests
     Private Shared Sub ChooseFile(Title As String, Name As String)
         Dim Dialog As Form = WaitForm(Title)
         Ui(Sub()
-               AllControls(Dialog).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Name
-               AllControls(Dialog).OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+               Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
+               Dim Owner = GetType(CommonDialog).GetNestedType("DialogForm", Hidden).GetField("owner", Hidden).GetValue(Dialog)
+               CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(Owner), ComboBox).Text = Name
+               CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(Owner), Button).PerformClick()
            End Sub)
     End Sub
 
