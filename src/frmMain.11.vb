@@ -870,6 +870,7 @@ Partial Public Class frmMain
         '
         Me.ToolStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButtonFlipFlop, Me.ToolStripSeparator7, Me.ToolStripButtonBack, Me.ToolStripButtonForward, Me.ToolStripSeparator8, Me.ToolStripButtonNewCap, Me.ToolStripButtonNewDoc, Me.ToolStripSeparator9, Me.ToolStripButtonUp, Me.ToolStripButtonDown, Me.ToolStripSeparator33, Me.ToolStripButtonIntLinkCopy, Me.ToolStripButtonSort, Me.ToolStripSeparator34, Me.ToolStripButtonErweitern, Me.ToolStripButtonReduzieren})
         Me.ToolStrip2.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.ToolStrip2.LayoutStyle = System.Windows.Forms.ToolStripLayoutStyle.Flow
         Me.ToolStrip2.Location = New System.Drawing.Point(0, 0)
         Me.ToolStrip2.Name = "ToolStrip2"
         Me.ToolStrip2.Size = New System.Drawing.Size(290, 25)
