@@ -265,7 +265,7 @@ Partial Public Class frmMain
         If IsNothing(TreeView1.SelectedNode.PrevNode) Then PrevNode = TreeView1.SelectedNode.Parent Else PrevNode = TreeView1.SelectedNode.PrevNode
 
         'Objekte vertauschen
-        TreeView1.Nodes.Remove(TreeView1.SelectedNode)
+        TreeView1.SelectedNode.Remove()
 
         Dim Index As Short
         ' PrevNode's index is read after the removal. With siblings A(0) and B(1) and B selected,
@@ -302,7 +302,7 @@ Partial Public Class frmMain
             ' The last child moves out of its chapter and lands just before the chapter's next
             ' sibling, which puts it directly after its old chapter.
             NextNode = TreeView1.SelectedNode.Parent.NextNode
-            TreeView1.Nodes.Remove(TreeView1.SelectedNode)
+            TreeView1.SelectedNode.Remove()
             Index = NextNode.Index
             NextNode.Parent.Nodes.Insert(Index, SelNode)
             NextNode.Parent.Expand()
@@ -318,7 +318,7 @@ Partial Public Class frmMain
             ' takes that sibling instead of the original selection.
             TreeView1.SelectedNode = SelNode
 
-            TreeView1.Nodes.Remove(TreeView1.SelectedNode)
+            TreeView1.SelectedNode.Remove()
 
             Index = NextNode.Index
             NextNode.Parent.Nodes.Insert(Index, SelNode)
