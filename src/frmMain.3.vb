@@ -277,6 +277,7 @@ Partial Public Class frmMain
 
         TreeView1.SelectedNode = SelNode
         TreeView1.SelectedNode.EnsureVisible()
+        SaveIt = True : ToolbarUpdate()
 
     End Sub
     Private Sub ToolStripButtonDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonDown.Click
@@ -326,6 +327,7 @@ Partial Public Class frmMain
 
             TreeView1.SelectedNode = NextNode
         End If
+        SaveIt = True : ToolbarUpdate()
     End Sub
     ''' <summary>
     ''' Restores the idle status hint once a menu closes.
