@@ -815,7 +815,7 @@ Partial Public Class frmMain
         ' KeyState is a bit set where 1 is the left mouse button and 8 the Ctrl key. Only that
         ' exact combination, 9, accepts the drag. Any other combination returns with the effect
         ' left at its default.
-        If e.KeyState <> 9 Then Exit Sub
+        If Not (ModifierKeys = Keys.Control And MouseButtons = MouseButtons.Left) Then Exit Sub ' KeyState 9; Mono passes 0
 
         ' Prüfen, ob das Objekt das benötigte Format hat
         If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) Then

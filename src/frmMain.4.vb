@@ -18,7 +18,7 @@ Partial Public Class frmMain
         End If
 
         ' Check to make sure the STRG button is down.
-        If e.KeyState <> 9 Then Return
+        If Not (ModifierKeys = Keys.Control And MouseButtons = MouseButtons.Left) Then Return ' KeyState 9; Mono passes 0
 
         Dim [pt] As Point
 
