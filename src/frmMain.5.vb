@@ -697,6 +697,7 @@ Partial Public Class frmMain
                             If Not TreeView1.SelectedNode.IsExpanded Then
                                 TreeView1.SelectedNode.Expand()
                             End If
+                            SaveIt = True : ToolbarUpdate()
                         End If
                     End With
                 End If
