@@ -13,7 +13,7 @@ Namespace Global.System.Windows.Forms
         Private Doc As HtmlDocument
         Private CachedHtml As String, CachedTags As List(Of Global.System.Text.RegularExpressions.Match)
         Private ReadOnly UndoList As New List(Of String), RedoList As New List(Of String)
-        Private Shown As String = "", Typed As Date, Setting As Boolean
+        Private Shown As String = "", FindWhat As String = "", Typed As Date, Setting As Boolean
         Private PrintText As String, PrintPos As Integer
         Friend LastEvent As HtmlDomEvent
         Public Event DocumentCompleted As WebBrowserDocumentCompletedEventHandler
@@ -60,15 +60,16 @@ Namespace Global.System.Windows.Forms
             NewDocument("")
         End Sub
 
-        ' Replaces the page, as a load or Document.Write does, and reports it complete.
-        Friend Sub NewDocument(html As String)
+        ' Replaces the page, as a load or Document.Write does, and reports it complete; a Write
+        ' keeps the document and so its attached handlers.
+        Friend Sub NewDocument(html As String, Optional written As Boolean = False)
             Setting = True
             Box.Text = html
             Setting = False
             Shown = Me.Html
             UndoList.Clear()
             RedoList.Clear()
-            Doc = New HtmlDocument(Me)
+            If Not written Then Doc = New HtmlDocument(Me)
             _ReadyState = WebBrowserReadyState.Complete
             RaiseEvent DocumentCompleted(Me, New WebBrowserDocumentCompletedEventArgs(New Uri("about:blank")))
         End Sub
@@ -92,6 +93,21 @@ Namespace Global.System.Windows.Forms
 
         Private Sub Box_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles Box.PreviewKeyDown
             OnPreviewKeyDown(e)
+        End Sub
+
+        ' Ctrl+F: the engine's find dialog, plainly an input box; each OK selects the next hit after
+        ' the selection (from the body's start again at the end), Abbrechen ends it.
+        Private Sub Box_KeyDown(sender As Object, e As KeyEventArgs) Handles Box.KeyDown
+            If Not (e.Control AndAlso e.KeyCode = Keys.F) Then Return
+            e.SuppressKeyPress = True
+            Do
+                FindWhat = Microsoft.VisualBasic.InputBox("Suchen nach:", "Suchen", FindWhat)
+                If FindWhat = "" Then Return
+                Dim r As New HtmlTextRange(Me, Box.SelectionStart + SelLength, 0)
+                If Not r.findText(FindWhat) Then r = Doc.Body.CreateTextRange()
+                If r.findText(FindWhat) Then r.select()
+                Box.ScrollToCaret()
+            Loop
         End Sub
 
         Private Sub Box_MouseUp(sender As Object, e As MouseEventArgs) Handles Box.MouseUp
@@ -350,9 +366,12 @@ Namespace Global.System.Windows.Forms
         End Sub
 
         Public Sub ShowPrintPreviewDialog()
+            ' Mono's preview keeps its own print controller on the document; printing needs it back.
+            Dim Controller As Printing.PrintController = PrintDoc.PrintController
             Using d As New PrintPreviewDialog With {.Document = PrintDoc}
                 d.ShowDialog(Me)
             End Using
+            PrintDoc.PrintController = Controller
         End Sub
 
         Private Sub PrintDoc_BeginPrint(sender As Object, e As Printing.PrintEventArgs) Handles PrintDoc.BeginPrint
@@ -442,7 +461,7 @@ Namespace Global.System.Windows.Forms
         End Function
 
         Public Sub Write(text As String)
-            WB.NewDocument(WB.Html & text)
+            WB.NewDocument(WB.Html & text, True)
         End Sub
 
         Public Sub ExecCommand(command As String, showUI As Boolean, value As Object)
