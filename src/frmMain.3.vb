@@ -267,7 +267,7 @@ Partial Public Class frmMain
         If IsNothing(TreeView1.SelectedNode.PrevNode) Then PrevNode = TreeView1.SelectedNode.Parent Else PrevNode = TreeView1.SelectedNode.PrevNode
 
         'Objekte vertauschen
-        TreeView1.Nodes.Remove(TreeView1.SelectedNode)
+        TreeView1.SelectedNode.Remove()
 
         Dim Index As Short
         ' PrevNode's index is read after the removal. With siblings A(0) and B(1) and B selected,
@@ -279,6 +279,7 @@ Partial Public Class frmMain
 
         TreeView1.SelectedNode = SelNode
         TreeView1.SelectedNode.EnsureVisible()
+        SaveIt = True : ToolbarUpdate()
 
     End Sub
     Private Sub ToolStripButtonDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonDown.Click
@@ -304,7 +305,7 @@ Partial Public Class frmMain
             ' The last child moves out of its chapter and lands just before the chapter's next
             ' sibling, which puts it directly after its old chapter.
             NextNode = TreeView1.SelectedNode.Parent.NextNode
-            TreeView1.Nodes.Remove(TreeView1.SelectedNode)
+            TreeView1.SelectedNode.Remove()
             Index = NextNode.Index
             NextNode.Parent.Nodes.Insert(Index, SelNode)
             NextNode.Parent.Expand()
@@ -320,7 +321,7 @@ Partial Public Class frmMain
             ' takes that sibling instead of the original selection.
             TreeView1.SelectedNode = SelNode
 
-            TreeView1.Nodes.Remove(TreeView1.SelectedNode)
+            TreeView1.SelectedNode.Remove()
 
             Index = NextNode.Index
             NextNode.Parent.Nodes.Insert(Index, SelNode)
@@ -328,6 +329,7 @@ Partial Public Class frmMain
 
             TreeView1.SelectedNode = NextNode
         End If
+        SaveIt = True : ToolbarUpdate()
     End Sub
     ''' <summary>
     ''' Restores the idle status hint once a menu closes.
@@ -815,7 +817,7 @@ Partial Public Class frmMain
         ' KeyState is a bit set where 1 is the left mouse button and 8 the Ctrl key. Only that
         ' exact combination, 9, accepts the drag. Any other combination returns with the effect
         ' left at its default.
-        If e.KeyState <> 9 Then Exit Sub
+        If Not (ModifierKeys = Keys.Control And MouseButtons = MouseButtons.Left) Then Exit Sub ' KeyState 9; Mono passes 0
 
         ' Prüfen, ob das Objekt das benötigte Format hat
         If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) Then
