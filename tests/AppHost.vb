@@ -16,6 +16,9 @@ Public Module AppHost
             MyBase.OnCreateMainForm()
             Window = CType(MainForm, frmMain)
             AddHandler MainForm.Load, Sub() Loaded.Set()
+            ' Mono's TextBox painting (Document.Draw) now and then throws a NullReferenceException; unhandled,
+            ' Mono ends the program's message loop (Application.Exit) and all later tests fail.
+            AddHandler Application.ThreadException, Sub(s, e) If Not e.Exception.StackTrace.Contains("Windows.Forms.Document.Draw") Then Application.Exit()
         End Sub
     End Class
 

@@ -15,6 +15,12 @@ Public Class EditorTests
         Ui(Sub()
                ForgetFileDialogs()
                Window.OpenFileDialog1 = New OpenFileDialog()
+               ' The entries are on as at the start: a menu that another test opened (MouseEnter) may have turned them off.
+               For Each Menu As ToolStripMenuItem In Window.MenuStrip1.Items
+                   For Each Item As ToolStripItem In Menu.DropDownItems
+                       Item.Enabled = True
+                   Next
+               Next
            End Sub)
     End Sub
 
