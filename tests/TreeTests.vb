@@ -35,10 +35,12 @@ Public Class TreeTests
         Item.PerformClick()
     End Sub
 
-    ''' <summary>A new blank book with the tree shown, writable, search options off.</summary>
+    ''' <summary>A new blank book from the shipped templates, tree shown, writable, search options off.</summary>
     Private Shared Sub Fresh()
         If Window.ToolStripButtonFlipFlop.Text <> "Suchen" Then Window.ToolStripButtonFlipFlop.PerformClick()
         NurLesen = 0 : AuswahlGS1 = False : AuswahlGS2 = False
+        PfadVorlagen = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "BookME", "Formatvorlagen") & "/"
+        Kapitelvorlage = "Dokumentenvorlage 3.htm" : Dokumentenvorlage = "Dokumentenvorlage 3.htm"
         Window.CheckBox1Suchen.Checked = False : Window.CheckBox2Suchen.Checked = False
         Run("InitNeueBookMEDatei")
     End Sub
