@@ -60,6 +60,17 @@ Public Module AppHost
         GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("RemoveClass").Invoke(Nothing, {"FileDialog"})
     End Sub
 
+    ''' <summary>Answers Mono's open or save dialog titled Title with the file Name.</summary>
+    Public Sub ChooseFile(Title As String, Name As String)
+        Dim Dialog As Form = WaitForm(Title)
+        Ui(Sub()
+               Const Hidden = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+               Dim Owner = GetType(CommonDialog).GetNestedType("DialogForm", Hidden).GetField("owner", Hidden).GetValue(Dialog)
+               CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(Owner), ComboBox).Text = Name
+               CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(Owner), Button).PerformClick()
+           End Sub)
+    End Sub
+
     ''' <summary>Runs a step on the program's thread and waits for it.</summary>
     Public Sub Ui(Action As Action)
         Ui(Function()

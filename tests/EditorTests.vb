@@ -170,17 +170,6 @@ Public Class EditorTests
         Assert.Contains(">Eins Zwei Drei <div", Html)
     End Sub
 
-    ''' <summary>Answers the open file dialog titled Title with the file Name.</summary>
-    Private Shared Sub ChooseFile(Title As String, Name As String)
-        Dim Dialog As Form = WaitForm(Title)
-        Ui(Sub()
-               Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
-               Dim Owner = GetType(CommonDialog).GetNestedType("DialogForm", Hidden).GetField("owner", Hidden).GetValue(Dialog)
-               CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(Owner), ComboBox).Text = Name
-               CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(Owner), Button).PerformClick()
-           End Sub)
-    End Sub
-
     ''' <summary>Opens frmHyperlink over the selected Word, lets Answer fill it and clicks OK.</summary>
     Private Shared Sub Link(Word As String, Answer As Action(Of frmHyperlink))
         Dim Started = UiAsync(Sub()

@@ -39,14 +39,8 @@ Public Class FileTests
         Ui(Sub() CType(Box.Controls.Find(Button, True)(0), Button).PerformClick())
     End Sub
 
-    ' Fills in the open or save dialog of Mono (titled Title) and presses its Open/Save button.
     Private Shared Sub ChooseFile(Title As String, FileName As String)
-        WaitForm(Title)
-        Ui(Sub()
-               Dim Dialog As FileDialog = If(Title = "Öffnen", CType(Window.OpenFileDialog1, FileDialog), Window.SaveFileDialog1)
-               CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(Dialog), ComboBox).Text = Win(FileName)
-               CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(Dialog), Button).PerformClick()
-           End Sub)
+        AppHost.ChooseFile(Title, Win(FileName))
     End Sub
 
     Private Shared Function Open(FileName As String) As IAsyncResult

@@ -173,12 +173,7 @@ Public Class OptionsTests
     ''' <summary>Starts a step that opens frmMain.OpenFileDialog1 (Mono's dialog titled Title) and chooses FileName in it.</summary>
     Private Sub ChooseFile(Title As String, FileName As String, Action As Action)
         Dim Started = UiAsync(Action)
-        WaitForm(Title)
-        Ui(Sub()
-               Dim Field = Function(Name As String) GetType(FileDialog).GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Window.OpenFileDialog1)
-               CType(Field("fileNameComboBox"), ComboBox).Text = FileName
-               CType(Field("openSaveButton"), Button).PerformClick()
-           End Sub)
+        AppHost.ChooseFile(Title, FileName)
         Finish(Started)
     End Sub
 
