@@ -152,7 +152,7 @@ Partial Friend Class frmExportieren
                                 Loop
 
                                 My.Computer.FileSystem.WriteAllText(path & indexName, datastream, False, System.Text.Encoding.UTF8)
-                                i = InStrRev(PfadundDatei.Text, "\")
+                                i = InStrRev(Replace(PfadundDatei.Text, "/", "\"), "\")
                                 ' This takes the file name part of the target, for example
                                 ' "C:\out\Hilfe.chm" gives "Hilfe.chm". The title below drops
                                 ' the last four characters, giving "Hilfe".
@@ -170,7 +170,7 @@ Partial Friend Class frmExportieren
                                 ' From here on, indexName holds the project file name (for
                                 ' example "Hilfe.chm" becomes "Hilfe.hhp"), not the topic page
                                 ' written above.
-                                i = InStrRev(PfadundDatei.Text, "\")
+                                i = InStrRev(Replace(PfadundDatei.Text, "/", "\"), "\")
                                 If i = 0 Then
                                     indexName = PfadundDatei.Text
                                 Else
@@ -291,7 +291,7 @@ Partial Friend Class frmExportieren
                                     datastream = Replace(datastream, "href=""bookme:{{" & Mid(datastream, x + 15, 7), "href=""#")
                                 Loop
 
-                                i = InStrRev(Module1.Dateiname, "\")
+                                i = InStrRev(Replace(Module1.Dateiname, "/", "\"), "\")
                                 If i = 0 Then
                                     ' The temporary page sits next to the open document. It
                                     ' gets a "~temp" prefix and its last three characters
@@ -325,7 +325,7 @@ Partial Friend Class frmExportieren
                                 System.IO.Directory.CreateDirectory(path & "\files")
                                 ' The last folder segment names the folder inside the archive,
                                 ' for example "C:\out\doc" gives "doc".
-                                i = InStrRev(path, "\")
+                                i = InStrRev(Replace(path, "/", "\"), "\")
                                 If i = 0 Then
                                     zipName = path
                                 Else

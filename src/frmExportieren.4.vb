@@ -101,7 +101,7 @@ Partial Friend Class frmExportieren
                 ' The search starts one character before the end, so a trailing backslash is
                 ' ignored. "C:\Daten\buch.htm" gives "C:\Daten", and "C:\Daten\" gives "C:".
                 ' Without any backslash the whole text is shown.
-                Pos = InStrRev(PfadundDatei.Text, "\", Len(PfadundDatei.Text) - 1, CompareMethod.Binary)
+                Pos = InStrRev(Replace(PfadundDatei.Text, "/", "\"), "\", Len(PfadundDatei.Text) - 1, CompareMethod.Binary)
                 If Pos = 0 Then Pfad = PfadundDatei.Text Else Pfad = Microsoft.VisualBasic.Left(PfadundDatei.Text, Pos - 1)
                 Label3.Visible = True
                 Label3.Enabled = True
@@ -197,7 +197,7 @@ Partial Friend Class frmExportieren
             End If
 
             'Namen der Datei (ohne Pfad) speichern
-            p = InStrRev(Pfad, "\", -1, CompareMethod.Binary)
+            p = InStrRev(Replace(Pfad, "/", "\"), "\", -1, CompareMethod.Binary)
             If p = 0 Then
                 Name = Pfad
             Else

@@ -38,7 +38,7 @@ Partial Class frmExportieren
 
             If Dir(Projektverzeichnis & "\images", vbDirectory) = "" Then MkDir(Projektverzeichnis & "\images")
 
-            pos = InStrRev(Projektverzeichnis, "\")
+            pos = InStrRev(Replace(Projektverzeichnis, "/", "\"), "\")
             Dim Bild As String
 
             If pos = 0 Then
@@ -80,7 +80,7 @@ Partial Class frmExportieren
             My.Computer.FileSystem.WriteAllText(Projektverzeichnis & Pointer, International(temp), False, System.Text.Encoding.UTF8)
 
             'Projektdatei
-            pos = InStrRev(PfadundDatei.Text, "\")
+            pos = InStrRev(Replace(PfadundDatei.Text, "/", "\"), "\")
             ' temp is the target file name only, e.g. "Hilfe.chm". The title drops its last 4
             ' characters, which assumes a three-letter extension.
             temp = Strings.Right(PfadundDatei.Text, Len(PfadundDatei.Text) - pos)
@@ -122,7 +122,7 @@ Partial Class frmExportieren
 
             datastream = datastream & PicNames & vbCrLf & "[INFOTYPES]" & vbCrLf & vbCrLf
 
-            pos = InStrRev(PfadundDatei.Text, "\")
+            pos = InStrRev(Replace(PfadundDatei.Text, "/", "\"), "\")
             If pos = 0 Then
                 Pointer = PfadundDatei.Text
             Else
@@ -264,7 +264,7 @@ Partial Class frmExportieren
             Loop
 
             Dim tmpFile As String
-            ZeichenPos = InStrRev(Dateiname, "\")
+            ZeichenPos = InStrRev(Replace(Dateiname, "/", "\"), "\")
 
             If ZeichenPos = 0 Then
                 ' The temporary page sits beside Dateiname with a "~temp" prefix and "htm"
@@ -434,7 +434,7 @@ Partial Class frmExportieren
             Directory.CreateDirectory(Projektverzeichnis & "\images")
             Directory.CreateDirectory(Projektverzeichnis & "\files")
 
-            pos = InStrRev(Projektverzeichnis, "\")
+            pos = InStrRev(Replace(Projektverzeichnis, "/", "\"), "\")
             If pos = 0 Then
                 temp = Projektverzeichnis
             Else
@@ -507,7 +507,7 @@ Partial Class frmExportieren
                 ' An empty directory name puts the frameset at the archive root, beside the folder
                 ' named temp that it refers to.
                 TempZip.AddFile(Projektverzeichnis & ".htm", "")
-                TempZip.AddDirectory(Projektverzeichnis, Mid(Projektverzeichnis, InStrRev(Projektverzeichnis, "\") + 1))
+                TempZip.AddDirectory(Projektverzeichnis, Mid(Projektverzeichnis, InStrRev(Replace(Projektverzeichnis, "/", "\"), "\") + 1))
                 TempZip.Save(Projektverzeichnis & ".zip")
             End Using
 

@@ -350,7 +350,7 @@ Partial Class frmExportieren
                             ' Starting before the trailing backslash finds the one in front of the
                             ' last folder, so for "C:\Books\Mein\" the reference becomes
                             ' "Mein\images\a.png".
-                            idx = InStrRev(Pfad, "\", Pfad.Length - 1)
+                            idx = InStrRev(Replace(Pfad, "/", "\"), "\", Pfad.Length - 1)
                             If idx = 0 Then
                                 temp = Replace(temp, str, Pfad & "images" & img)
                             Else
@@ -388,7 +388,7 @@ Partial Class frmExportieren
                         Else
                             My.Computer.FileSystem.CopyFile(image, Pfad & "images" & img)
                         End If
-                        idx = InStrRev(Pfad, "\", Pfad.Length - 1)
+                        idx = InStrRev(Replace(Pfad, "/", "\"), "\", Pfad.Length - 1)
                         If idx = 0 Then
                             temp = Replace(temp, str, Pfad & "images" & img)
                         Else
@@ -424,7 +424,7 @@ Partial Class frmExportieren
                         Else
                             My.Computer.FileSystem.CopyFile(image, Pfad & "images" & img)
                         End If
-                        idx = InStrRev(Pfad, "\", Pfad.Length - 1)
+                        idx = InStrRev(Replace(Pfad, "/", "\"), "\", Pfad.Length - 1)
                         If idx = 0 Then
                             temp = Replace(temp, str, Pfad & "images" & img)
                         Else
@@ -470,7 +470,7 @@ Partial Class frmExportieren
                         Else
                             My.Computer.FileSystem.CopyFile(image, Pfad & "images" & img)
                         End If
-                        idx = InStrRev(Pfad, "\", Pfad.Length - 1)
+                        idx = InStrRev(Replace(Pfad, "/", "\"), "\", Pfad.Length - 1)
                         If idx = 0 Then
                             temp = Replace(temp, str, Pfad & "images" & img)
                         Else

@@ -216,7 +216,7 @@ Partial Class frmExportieren
                         ' Searching from Length-1 skips Pfad's trailing backslash and finds the
                         ' one before its last folder. For Pfad "C:\out\book\" the link becomes
                         ' "book\files\x.pdf".
-                        tpos2 = InStrRev(Pfad, "\", Pfad.Length - 1)
+                        tpos2 = InStrRev(Replace(Pfad, "/", "\"), "\", Pfad.Length - 1)
                         ' If Pfad has no other backslash, the whole Pfad is put in front of
                         ' "files".
                         If tpos2 = 0 Then

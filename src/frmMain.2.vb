@@ -253,7 +253,7 @@ Partial Public Class frmMain
                 Else
                     ' *** Kopie anlegen ***
                     If KopieAnlegen = 1 Then
-                        Dim Position As Short = InStrRev(AutoDatei, "\")
+                        Dim Position As Short = InStrRev(Replace(AutoDatei, "/", "\"), "\")
                         If Position > 0 Then
                             ' "Kopie von " adds 10 characters, so the backup is made only when its
                             ' file name stays at 200 characters or fewer. A 190-character name
@@ -286,7 +286,7 @@ Partial Public Class frmMain
             If My.Computer.FileSystem.FileExists(Dateiname) Then
                 ' *** Kopie anlegen ***
                 If KopieAnlegen = 1 Then
-                    Dim Position As Short = InStrRev(Dateiname, "\")
+                    Dim Position As Short = InStrRev(Replace(Dateiname, "/", "\"), "\")
                     If Position > 0 Then
                         If Len(Mid(Dateiname, Position + 1)) + 10 <= 200 Then
                             ' Here AutoDatei receives the backup path, while Dateiname keeps the

@@ -603,7 +603,7 @@ Partial Public Class frmMain
                             If KopieAnlegen = 1 Then
                                 'Kopie anlegen
 
-                                SlashCtr = InStrRev(.FileName, "\")
+                                SlashCtr = InStrRev(Replace(.FileName, "/", "\"), "\")
                                 If SlashCtr > 0 Then
                                     ' "Kopie von " is 10 characters, so the copy's file name may
                                     ' be at most 200 characters. A 190-character name gives 200

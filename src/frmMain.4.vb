@@ -337,7 +337,7 @@ Partial Public Class frmMain
                     Dateiname = .FileName
                     DateiSpeichern(Dateiname)
                     AutoDatei = Dateiname
-                    posi = CShort(InStrRev(Dateiname, "\"))
+                    posi = CShort(InStrRev(Replace(Dateiname, "/", "\"), "\"))
                     If posi = 0 Then
                         Me.Text = "BookME Portable - [" + Dateiname + "]"
                     Else

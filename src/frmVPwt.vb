@@ -37,7 +37,7 @@ Partial Friend Class frmVPwt
         End If
         ' InStrRev gives 0 when Dateiname has no backslash. Otherwise only the name after the last
         ' one is shown, so C:\a\b.txt gives x = 5 and b.txt.
-        x = InStrRev(Dateiname, "\")
+        x = InStrRev(Replace(Dateiname, "/", "\"), "\")
         If x = 0 Then
             Label2.Text = "Datei: " & Dateiname
         Else

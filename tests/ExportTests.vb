@@ -30,7 +30,7 @@ Public Class ExportTests
                 "</head>" & vbCrLf & "<body>" & vbCrLf & Pages(i + 3) & vbCrLf & "</body>" & vbCrLf & "</html>" & vbCrLf & New String(ChrW(11), 2)
         Next
         File.WriteAllText(Path.Combine(Dir, Name), s & "UTF-8")
-        Return Dir & "\" & Name
+        Return Path.Combine(Dir, Name)
     End Function
 
     ' Chapters, documents, pictures (one missing), internal links and an anchor.
@@ -67,7 +67,7 @@ Public Class ExportTests
                If Compiler IsNot Nothing Then Assert.False(Wizard.WeiterButton.Enabled) : Wizard.PfadundDatei.Text = Compiler
                Assert.True(Wizard.WeiterButton.Enabled)
                Wizard.WeiterButton.PerformClick()
-               Wizard.PfadundDatei.Text = Path.Combine(Dir, "out") & "\" & Target
+               Wizard.PfadundDatei.Text = Out(Target)
                Wizard.WeiterButton.PerformClick()
            End Sub)
         UiAsync(Sub() Wizard.WeiterButton.PerformClick())
@@ -227,7 +227,7 @@ Public Class ExportTests
             Dim Target As String = Out(Rule)
             Directory.CreateDirectory(Path.Combine(Target, "images"))
             Dim Wizard = Ui(Function() New frmExportieren())
-            Dim Html As String = Run(Wizard, Rule, Page, Path.Combine(Dir, "out") & "\" & Rule & "\")
+            Dim Html As String = Run(Wizard, Rule, Page, Target & "\")
             Dim Local As String = If(Rule = "PathChange", Rule & "\images\bild.png", "images\bild.png")
             Assert.Equal(2, Split(Html, "src=""" & Local & """").Length)
             Assert.Contains("background=""" & Local & """", Html)

@@ -17,11 +17,6 @@ Public Class FileTests
         Return Path.Combine(Folder, Name)
     End Function
 
-    ' The path form the program expects: backslashes, which MONO_IOMAP maps.
-    Private Shared Function Win(FileName As String) As String
-        Return FileName.Replace("/", "\")
-    End Function
-
     Private Shared Function Click(Item As Func(Of ToolStripItem)) As IAsyncResult
         Return UiAsync(Sub() Item().PerformClick())
     End Function
@@ -37,10 +32,6 @@ Public Class FileTests
     Private Shared Sub PressNeu(Button As String)
         Dim Box As Form = WaitForm("frmNeu")
         Ui(Sub() CType(Box.Controls.Find(Button, True)(0), Button).PerformClick())
-    End Sub
-
-    Private Shared Sub ChooseFile(Title As String, FileName As String)
-        AppHost.ChooseFile(Title, Win(FileName))
     End Sub
 
     Private Shared Function Open(FileName As String) As IAsyncResult
@@ -71,7 +62,7 @@ Public Class FileTests
     <Fact>
     Public Sub NewAsksToSaveChangesThenMakesEBookBlankBookOrNothing()
         NewBook()
-        Dateiname = Win(Fresh("Offen.bme")) : VPwt = TextToHex("pw") & New String(Chr(11), 16) : SaveIt = True
+        Dateiname = Fresh("Offen.bme") : VPwt = TextToHex("pw") & New String(Chr(11), 16) : SaveIt = True
         Dim Started As IAsyncResult = Click(Function() Window.NeuToolStripMenuItem)
         Assert.Contains("Aktuelle Änderungen speichern?", Answer("Cancel"))
         Finish(Started)
@@ -126,6 +117,7 @@ Public Class FileTests
         Assert.Empty(Children(Function() Window.TreeView1.Nodes(0)))
 
         Started = Open(FileName)
+        Assert.Equal("Datei: Rund.bme", Ui(Function() CType(WaitForm("frmVPwt"), frmVPwt).Label2.Text))
         Password("falsch")
         Assert.Contains("Ungültiges Passwort", Answer())
         Password("geheim")
@@ -223,7 +215,7 @@ Public Class FileTests
         Dim FileName As String = Fresh("Auto.bme")
         NewBook()
         Ui(Sub()
-               Dateiname = Win(FileName)
+               Dateiname = FileName
                SaveIt = True
                Window.Timer1.Interval = 500
                Window.Timer1.Enabled = True
