@@ -110,6 +110,23 @@ Namespace Global.System.Windows.Forms
             Loop
         End Sub
 
+        ' Outside edit mode the status text is the address of the link whose text is under the mouse.
+        Private Sub Box_MouseMove(sender As Object, e As MouseEventArgs) Handles Box.MouseMove
+            Dim i As Integer = Box.GetCharIndexFromPosition(e.Location)
+            Dim a As HtmlElement = OpenElements(i).FindLast(Function(x) x.TagName = "A" AndAlso x.InnerStart <= i AndAlso i < x.InnerEnd)
+            Status(If(a Is Nothing OrElse Editing, "", a.GetAttribute("href")))
+        End Sub
+
+        Private Sub Box_MouseLeave(sender As Object, e As EventArgs) Handles Box.MouseLeave
+            Status("")
+        End Sub
+
+        Private Sub Status(text As String)
+            If text = StatusText Then Return
+            _StatusText = text
+            RaiseEvent StatusTextChanged(Me, EventArgs.Empty)
+        End Sub
+
         Private Sub Box_MouseUp(sender As Object, e As MouseEventArgs) Handles Box.MouseUp
             If e.Button = MouseButtons.Left Then Doc.RaiseClick()
         End Sub
@@ -247,8 +264,24 @@ Namespace Global.System.Windows.Forms
             Return Editing
         End Function
 
-        Friend Function CommandState(command As String) As Boolean
-            Dim open As List(Of HtmlElement) = OpenElements(Box.SelectionStart)
+        ' Where the runs of text in the selection start (tags and blanks skipped); the selection's
+        ' start if it holds no text.
+        Friend Function TextStarts() As List(Of Integer)
+            Dim s As Integer = Box.SelectionStart, e As Integer = s + SelLength, p As Integer = s, starts As New List(Of Integer)
+            For Each m In Tags
+                If m.Index >= e Then Exit For
+                If m.Index < s Then Continue For
+                If Html.Substring(p, m.Index - p).Trim <> "" Then starts.Add(p)
+                p = m.Index + m.Length
+            Next
+            If Html.Substring(p, Math.Max(0, e - p)).Trim <> "" Then starts.Add(p)
+            If starts.Count = 0 Then starts.Add(s)
+            Return starts
+        End Function
+
+        ' A command's state or value at the position pos, by default where the selected text starts.
+        Friend Function CommandState(command As String, Optional pos As Integer = -1) As Boolean
+            Dim open As List(Of HtmlElement) = OpenElements(If(pos < 0, TextStarts()(0), pos))
             Dim names As List(Of String) = open.ConvertAll(Function(x) x.TagName)
             Select Case command.ToLower
                 Case "bold"
@@ -267,8 +300,8 @@ Namespace Global.System.Windows.Forms
             Return False
         End Function
 
-        Friend Function CommandValue(command As String) As Object
-            Dim open As List(Of HtmlElement) = OpenElements(Box.SelectionStart)
+        Friend Function CommandValue(command As String, Optional pos As Integer = -1) As Object
+            Dim open As List(Of HtmlElement) = OpenElements(If(pos < 0, TextStarts()(0), pos))
             Select Case command.ToLower
                 Case "fontname"
                     Dim face As String = HtmlSource.Inherited(open, "face")
@@ -283,7 +316,7 @@ Namespace Global.System.Windows.Forms
                     Dim col As Color = ColorTranslator.FromHtml(c)
                     Return col.R + col.G * 256 + col.B * 65536
             End Select
-            Return CommandState(command)
+            Return CommandState(command, pos)
         End Function
 
         Friend Sub Exec(command As String, showUI As Boolean, value As Object)
@@ -324,7 +357,16 @@ Namespace Global.System.Windows.Forms
                     Next
                     Put(s, l, "<" & t & ">" & vbCrLf & items & "</" & t & ">", True)
                 Case "removeformat"
-                    Put(s, l, HtmlSource.RemoveFormat(sel), True)
+                    ' The formatting elements around the selection are taken in where it fills them, else
+                    ' closed before it and opened again after it.
+                    Dim e As Integer = s + l, closing As String = "", opening As String = "", plain As String = HtmlSource.RemoveFormat(sel)
+                    For Each x In Enumerable.Reverse(OpenElements(s))
+                        If HtmlSource.RemoveFormat("<" & x.TagName & ">") <> "" OrElse x.InnerEnd < e Then Exit For
+                        If s = x.InnerStart Then s = x.Start Else closing &= "</" & x.TagName.ToLower & ">"
+                        If e = x.InnerEnd Then e = x.OuterEnd Else opening = Html.Substring(x.Start, x.InnerStart - x.Start) & opening
+                    Next
+                    Put(s, e - s, closing & plain & opening, False)
+                    SelectSpan(s + closing.Length, plain.Length)
                 Case "unlink"
                     LinkSpan(s, l)
                     Put(s, l, HtmlSource.Unlink(Html.Substring(s, l)), True)
@@ -353,10 +395,14 @@ Namespace Global.System.Windows.Forms
             End Select
         End Sub
 
+        ' Mono's print dialog wraps the document's print controller in one with a status dialog, which
+        ' the preview would print through (to the printer); the print gets it, the document keeps its own.
         Public Sub ShowPrintDialog()
+            Dim Controller As Printing.PrintController = PrintDoc.PrintController
             Using d As New PrintDialog With {.Document = PrintDoc, .UseEXDialog = True}
                 If d.ShowDialog(Me) = DialogResult.OK Then PrintDoc.Print()
             End Using
+            PrintDoc.PrintController = Controller
         End Sub
 
         Public Sub ShowPageSetupDialog()
@@ -560,14 +606,17 @@ Namespace Global.System.Windows.Forms
             End Set
         End Property
 
-        ' The first character shown stands for the scroll position.
+        ' The first character shown stands for the scroll position; setting it keeps the selection
+        ' (Mono's TextBox keeps the caret in view).
         Public Property ScrollTop As Integer
             Get
                 Return WB.Box.GetCharIndexFromPosition(New Point(1, 1))
             End Get
             Set(value As Integer)
+                Dim s As Integer = WB.Box.SelectionStart, l As Integer = WB.SelLength
                 WB.SelectSpan(Math.Min(value, WB.Box.TextLength), 0)
                 WB.Box.ScrollToCaret()
+                WB.SelectSpan(s, l)
             End Set
         End Property
 

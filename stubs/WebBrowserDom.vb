@@ -17,6 +17,8 @@ Namespace Global.System.Windows.Forms
             End Get
             Set(value As String)
                 WB.Box.ReadOnly = value.ToLower <> "on"
+                ' Edit mode without a selection has the caret in the body's content.
+                If WB.Editing AndAlso WB.SelLength = 0 Then WB.SelectSpan(WB.Document.Body.InnerStart, 0)
             End Set
         End Property
 
@@ -54,8 +56,9 @@ Namespace Global.System.Windows.Forms
             Return WB.CommandValue(command)
         End Function
 
+        ' True where the runs of selected text differ in the value.
         Public Function queryCommandIndeterm(command As String) As Boolean
-            Return False
+            Return WB.TextStarts().Select(Function(p) WB.CommandValue(command, p)).Distinct().Count() > 1
         End Function
     End Class
 
@@ -266,10 +269,12 @@ Namespace Global.System.Windows.Forms
             Return Text.RegularExpressions.Regex.Replace(html, "^(\s*)<blockquote\b[^>]*>(.*)</blockquote>(\s*)$", "$1$2$3", Opt)
         End Function
 
-        ' The text a reader sees: no tags, blanks collapsed, a line break after each block.
+        ' The text a reader sees: no tags, blanks collapsed and none beside a block's tags, a line break
+        ' after each block.
         Friend Shared Function PlainText(html As String) As String
             Dim s As String = Text.RegularExpressions.Regex.Replace(html, "<(script|style|head|title)\b.*?</\1>|<!--.*?-->", "", Opt)
             s = Text.RegularExpressions.Regex.Replace(s, "\s+", " ")
+            s = Text.RegularExpressions.Regex.Replace(s, " ?(<(p|div|h[1-6]|li|tr|table|ul|ol|blockquote)\b[^>]*>) ?", "$1", Opt)
             s = Text.RegularExpressions.Regex.Replace(s, " ?<(br|hr|/p|/div|/h[1-6]|/li|/tr|/table|/ul|/ol|/blockquote)\b[^>]*> ?", vbCrLf, Opt)
             s = Text.RegularExpressions.Regex.Replace(s, "<[^>]*>", "")
             Return Net.WebUtility.HtmlDecode(s).Replace(ChrW(160), " ")

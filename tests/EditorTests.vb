@@ -101,6 +101,13 @@ Public Class EditorTests
         Assert.Equal("Speichern", Ui(Function() Window.EditierenToolStripMenuItem.Text))
         Ui(Sub() Window.EditierenToolStripMenuItem.PerformClick())
         Assert.False(EditorActive)
+        ' without the placeholder what is inserted lands in the body
+        Edit(Page.Replace("Hier Text eingeben...", "Frei"))
+        Ui(Sub()
+               Window.ToolStripButtonLine.PerformClick()
+               Key(Keys.F5)
+           End Sub)
+        Assert.Contains("<body><hr noshade size=1>", RText(RTextPtr))
     End Sub
 
     ''' <summary>Answers the open colour dialog with Pick.</summary>
@@ -140,7 +147,16 @@ Public Class EditorTests
                    Box.SelectedIndex = 3
                    Raise(Box, "OnDropDownClosed", EventArgs.Empty)
                End Sub)
+            Threading.Thread.Sleep(400)
+            Assert.Equal(3, Ui(Function() Box.SelectedIndex))
         Next
+        ' a selection over two fonts and sizes disables both boxes
+        Ui(Sub()
+               Dim Source = CType(Window.WebBrowser1.Controls(0), TextBox)
+               Source.Select(Source.Text.IndexOf("Zehn"), Source.Text.IndexOf("Elf<") + 3 - Source.Text.IndexOf("Zehn"))
+           End Sub)
+        Threading.Thread.Sleep(400)
+        Assert.False(Ui(Function() Window.ToolStripComboBox1.Enabled OrElse Window.ToolStripComboBox2.Enabled))
         Ui(Sub() Mark("Zwoelf"))
         Dim Step1 = UiAsync(Sub() Window.ToolStripButtonFontColor.PerformClick())
         PickColor(Color.FromArgb(255, 0, 0))
@@ -165,6 +181,8 @@ Public Class EditorTests
                           "<body bgcolor=""#00FF00"">", "<font size=""5"">Dreizehn</font>"}
             Assert.Contains(Part, Result)
         Next
+        Click(Window.SchriftformatierungEntfernenToolStripMenuItem, "Eins")
+        Assert.Contains("<p>Eins <i>Zwei</i>", Html)
         Ui(Sub() Window.AllesMarkierenToolStripMenuItem.PerformClick())
         Ui(Sub() Window.SchriftformatierungEntfernenToolStripMenuItem.PerformClick())
         Assert.Contains(">Eins Zwei Drei <div", Html)
@@ -215,6 +233,13 @@ Public Class EditorTests
         Raise(Window.WebBrowser1.Controls(0), "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
     End Sub
 
+    ''' <summary>The mouse moved in the page onto the first Text.</summary>
+    Private Shared Sub Hover(Text As String)
+        Dim Source = CType(Window.WebBrowser1.Controls(0), TextBox)
+        Dim At As Point = Source.GetPositionFromCharIndex(Source.Text.IndexOf(Text) + 1)
+        Raise(Source, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, At.X, At.Y + 2, 0))
+    End Sub
+
     <Fact>
     Public Sub InternalLinkCopiedFromTreeAndListInsertedAndFollowed()
         Show()
@@ -232,6 +257,10 @@ Public Class EditorTests
                Key(Keys.Control Or Keys.S)
            End Sub)
         Assert.Contains("<A href=""bookme:{{" & Target & "}}"">Wortlaut</A>", RText(RTextPtr))
+        Ui(Sub() Hover("Wortlaut"))
+        Assert.Equal("Interner Hyperlink", Ui(Function() Window.ToolStripStatusLabel1.Text))
+        Ui(Sub() Hover("Ein Wort"))
+        Assert.StartsWith("Drücken Sie F1", Ui(Function() Window.ToolStripStatusLabel1.Text))
         Ui(Sub()
                Mark("Wortlaut")
                ClickPage()
@@ -498,19 +527,24 @@ Public Class EditorTests
                AllControls(Dialog).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
            End Sub)
         Finish(Setup)
-        Dim Preview = UiAsync(Sub() Window.DruckvorschauToolStripMenuItem.PerformClick())
-        Dim Shown = CType(WaitForm("PrintPreviewDialog"), PrintPreviewDialog)
-        Threading.Thread.Sleep(500)
-        Assert.Equal("Einleitung", Ui(Function() Shown.Document.DocumentName))
-        Assert.Equal(39, Ui(Function() Shown.Document.DefaultPageSettings.Margins.Left))
-        Ui(Sub() Shown.Close())
-        Finish(Preview)
         Dim Jobs As Integer = PrintJobs()
+        Dim Preview As Action = Sub()
+                                    Dim Started = UiAsync(Sub() Window.DruckvorschauToolStripMenuItem.PerformClick())
+                                    Dim Shown = CType(WaitForm("PrintPreviewDialog"), PrintPreviewDialog)
+                                    Threading.Thread.Sleep(500)
+                                    Assert.Equal("Einleitung", Ui(Function() Shown.Document.DocumentName))
+                                    Assert.Equal(39, Ui(Function() Shown.Document.DefaultPageSettings.Margins.Left))
+                                    Ui(Sub() Shown.Close())
+                                    Finish(Started)
+                                End Sub
+        Preview()
         Dim Printing = UiAsync(Sub() Window.ToolStripButtonPrint.PerformClick())
         Dialog = WaitForm("Print")
         Ui(Sub() AllControls(Dialog).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick())
         Finish(Printing)
         Assert.Contains("<title>Einleitung</title>", Html)
+        ' a preview after the print prints nothing
+        Preview()
         Assert.Equal(Jobs + 1, PrintJobs())
     End Sub
 

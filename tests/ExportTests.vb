@@ -130,7 +130,7 @@ Public Class ExportTests
         Export(2, "TXT", "zweig.txt")
         Dim Text As String = File.ReadAllText(Out("zweig.txt"))
         Assert.StartsWith("Kapitel & <1>" & vbCrLf, Text)
-        Assert.Matches("Anker Dok[\s\S]*Dokument\r\n\r\n Text  zum Anker", Text)
+        Assert.Matches("Anker Dok[\s\S]*Dokument\r\n\r\nText  zum Anker", Text)
         Assert.DoesNotContain("Kapitel 2", Text)
     End Sub
 
