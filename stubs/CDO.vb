@@ -22,7 +22,7 @@ Namespace Global.CDO
             For Each m As Match In Regex.Matches(Html, "(?:<img[^>]*?\ssrc|\sbackground)\s*=\s*[""']?([^""' >]+)", RegexOptions.IgnoreCase)
                 Dim Src As String = m.Groups(1).Value
                 Dim Picture As String = If(Path.IsPathRooted(Src) OrElse Src Like "?:*", Src, Path.Combine(Folder, Src))
-                If Src.StartsWith("file:///") Then Picture = Src.Substring(8)
+                If Src.StartsWith("file:") Then Picture = New Uri(Src).LocalPath
                 If Added.Contains(Src) OrElse Not File.Exists(Picture) Then Continue For
                 Added.Add(Src)
                 Dim Part As New MimeKit.MimePart(MimeKit.MimeTypes.GetMimeType(Picture))

@@ -344,7 +344,7 @@ Namespace Global.System.Windows.Forms
                     If showUI Then
                         Using d As New OpenFileDialog With {.Title = "Bild einfügen", .Filter = "Bilder|*.jpg;*.jpeg;*.gif;*.png;*.bmp|Alle Dateien|*.*"}
                             If d.ShowDialog(Me) <> DialogResult.OK Then Return
-                            v = "file://" & d.FileName
+                            v = d.FileName
                         End Using
                     End If
                     Put(s, l, "<img src=""" & v & """>", False)

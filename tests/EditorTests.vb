@@ -308,10 +308,11 @@ Public Class EditorTests
                                 End Sub)
         ChooseFile("Bild einfügen", Picture)
         Finish(Inserting)
+        ' a picture that another program puts on the clipboard
+        Process.Start("xclip", "-selection clipboard -t image/png -i " & Picture).WaitForExit()
+        Threading.SpinWait.SpinUntil(Function() Ui(Function() Host.Clipboard.ContainsImage), 5000)
         Ui(Sub()
-               PutPicture()
                Key(Keys.Control Or Keys.V)
-               PutPicture()
                Window.EinfügenToolStripMenuItem1.PerformClick()
            End Sub)
         Dim Result As String = Html()
@@ -319,14 +320,9 @@ Public Class EditorTests
         Assert.Contains("<A class=bmeAnchor name=bookme_anchor2>Wortlaut</A><hr noshade size=1>", Result)
         Assert.Contains("<table style=""font-size:10pt; border:1px solid #0000FF; border-collapse:collapse;"" width=99% align=right", Result)
         Assert.Contains("<thead><tr><th colspan=2>Kopf</th></tr></thead><tbody><tr><td style=""font-size:10pt; border:1px solid #0000FF"">&nbsp;Hier Text eingeben...</td><td", Result)
-        Assert.Contains("<img src=""file://" & Picture & """>", Result)
+        Assert.Contains("<img src=""" & Picture & """>", Result)
         Dim Pasted As String() = Directory.GetFiles(AppHost.Folder, "B*.jpg")
         Assert.Equal(2, Pasted.Sum(Function(f) Split(Result, "<img src=""" & f & """ border=""0"" >").Length - 1))
-    End Sub
-
-    ''' <summary>Puts a picture on the clipboard (under Mono the program's Clipboard stand-in holds it).</summary>
-    Private Shared Sub PutPicture()
-        Window.GetType().Assembly.GetType("System.Windows.Forms.Clipboard").GetMethod("SetImage").Invoke(Nothing, {New Bitmap(4, 4)})
     End Sub
 
     <Fact>

@@ -33,13 +33,13 @@ Public Class ExportTests
         Return Dir & "\" & Name
     End Function
 
-    ' Chapters, documents, pictures (one missing), internal links and an anchor.
+    ' Chapters, documents, pictures (one missing, one by file URL), internal links and an anchor.
     Private Shared Function Standard() As String
         Return Book("buch.bme",
             "Buch", "K000000", "K000011", "<p>Äpfel € <A href=""bookme:{{00002}}"">eins</A></p>" & Pic("bild.png"),
             "Kapitel & <1>", "K000011", "K000022", "<p>" & Pic("bild.png") & " <A class=bmeAnchor name=bookme_anchor1>Anker</A> <A href=""bookme:{{00003}}"">Dok</A></p>",
             "Dokument", "K000022", "K000033", "<p>Text " & Pic("fehlt.png") & " <A href=""#bookme_anchor1"">zum Anker</A></p>",
-            "Kapitel 2", "K000011", "K000042", "<p>Zwei</p>")
+            "Kapitel 2", "K000011", "K000042", "<p>Zwei <img src=""file://" & Pics & "/bild.png""></p>")
     End Function
 
     ' Opens a book through Datei > Öffnen and selects the page Node.
@@ -173,7 +173,7 @@ Public Class ExportTests
         Assert.Contains("multipart/related", Mht)
         Assert.Contains("<a name=""bookme000000003""></a>", Mht)
         Assert.Contains("href=""#bookme000000002""", Mht)
-        Assert.Contains("Content-Type: image/png", Mht)
+        Assert.Equal(2, Split(Mht, "Content-Type: image/png").Length - 1)
     End Sub
 
     <Fact>
