@@ -54,8 +54,8 @@ Public Module AppHost
         Finish(Started)
     End Sub
 
-    ''' <summary>Mono's file dialogs start from their remembered folder and names, and hang where a backslash
-    ''' name (as the file tests give) left them: a new dialog starts without them.</summary>
+    ''' <summary>Mono's file dialogs start from their remembered folder and names, and hang where an earlier
+    ''' test's dialog left them: a new dialog starts without them.</summary>
     Public Sub ForgetFileDialogs()
         GetType(Form).Assembly.GetType("System.Windows.Forms.MWFConfig").GetMethod("RemoveClass").Invoke(Nothing, {"FileDialog"})
     End Sub
