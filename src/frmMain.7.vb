@@ -379,9 +379,9 @@ Partial Public Class frmMain
                             If r1 <= 0 Then Exit Do
                             p2 = r1
                             tstr = Mid(TextBox1.Text, p1, r1 - p1)
-                            ' A src starting with "file:" or with a drive letter such as "C:" is
-                            ' already local and left unchanged.
-                            If LCase(Strings.Left(tstr, 5)) <> "file:" And Mid(tstr, 2, 1) <> ":" Then
+                            ' A src starting with "file:", with a drive letter such as "C:" or with
+                            ' the platform's separator is already local and left unchanged.
+                            If LCase(Strings.Left(tstr, 5)) <> "file:" And Mid(tstr, 2, 1) <> ":" And Strings.Left(tstr, 1) <> IO.Path.DirectorySeparatorChar Then
                                 If LCase(Strings.Left(tstr, 5)) <> "http:" Then
                                     ' The base web address is asked for only once per run. An
                                     ' empty answer stops the scan, but links already rewritten are

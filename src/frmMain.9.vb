@@ -188,7 +188,7 @@ Errhandler:
                                 P1 = InStr(P2, Pic, """")
                                 If P1 > 0 Then
                                     Pic = Mid(Pic, P2, P1 - P2)
-                                    If Strings.Left(LCase(Pic), 5) = "file:" Or Mid(Pic, 2, 1) = ":" Then
+                                    If Strings.Left(LCase(Pic), 5) = "file:" Or Mid(Pic, 2, 1) = ":" Or Strings.Left(Pic, 1) = IO.Path.DirectorySeparatorChar Then
                                         If MsgBox("Soll das Bild '" & Pic & "'" & vbCr & "zur weiteren Verwendung gespeichert bleiben?", _
                                                   MsgBoxStyle.YesNo Or MsgBoxStyle.Information) = MsgBoxResult.No Then
                                             Kill(Pic)

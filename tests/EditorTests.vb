@@ -555,7 +555,7 @@ Public Class EditorTests
     <Fact>
     Public Sub DeleteSelectedPictureOutsideEditMode()
         Dim Picture As String = Path.Combine(AppHost.Folder, "Weg.png")
-        Dim Tag As String = "<img src=""file://" & Picture & """>"
+        Dim Tag As String = "<img src=""" & Picture & """>"
         Call New Bitmap(4, 4).Save(Picture)
         Show(Page.Replace("Ein Wort", Tag & "Ein Wort"))
         Dim Deleting = UiAsync(Sub()
@@ -563,17 +563,17 @@ Public Class EditorTests
                                    Box.Select(Box.Text.IndexOf(Tag), Tag.Length)
                                    Key(Keys.Delete)
                                End Sub)
-        Assert.Equal("Soll das Bild 'file://" & Picture & "'" & vbCr & "zur weiteren Verwendung gespeichert bleiben?", Answer("Yes"))
+        Assert.Equal("Soll das Bild '" & Picture & "'" & vbCr & "zur weiteren Verwendung gespeichert bleiben?", Answer("No"))
         Finish(Deleting)
         ' outside edit mode the engine deletes nothing (Delete acts in design mode only)
         Assert.Contains(Tag & "Ein Wort", Html)
-        Assert.True(File.Exists(Picture))
+        Assert.False(File.Exists(Picture))
     End Sub
 
     <Fact>
     Public Sub PicLinkCheckRewritesOnlyFetchableSources()
         Dim Address As String = Serve(2)
-        Dim Pictures As String = "<img src=""http://" & Address & "/a.gif""><img src=""file:///x.png""><img src=""C:\x.png""><img src="""">" &
+        Dim Pictures As String = "<img src=""http://" & Address & "/a.gif""><img src=""file:///x.png""><img src=""C:\x.png""><img src=""/x.png""><img src="""">" &
             "<img src=""http://" & Address & "/missing.png""><img src=""rel.png""><img src=""http://" & Address & "/b.png"">"
         Edit()
         Dim Pasting = UiAsync(Sub()

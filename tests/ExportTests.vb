@@ -222,7 +222,8 @@ Public Class ExportTests
 
     <Fact>
     Public Sub PathChangeCopiesPicturesAndListsMissingOnce()
-        Dim Page As String = Pic("bild.png") & Pic("fehlt.png") & Pic("fehlt.png") & "<img src=""rel/x.png""><td background=""" & Pics & "\bild.png"">"
+        Dim Missing As String = "<img src=""file://" & Pics & "/fehlt.png"">"
+        Dim Page As String = Pic("bild.png") & Missing & Missing & "<img src=""rel/x.png""><td background=""file://" & Pics & "/bild.png"">"
         For Each Rule In {"PathChange", "PathChange2"}
             Dim Target As String = Out(Rule)
             Directory.CreateDirectory(Path.Combine(Target, "images"))
