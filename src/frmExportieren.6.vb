@@ -322,7 +322,7 @@ Partial Class frmExportieren
                 End If
             End If
             If str.Length > 0 Then
-                If Strings.Left(str, 8) = "file:///" And IO.Path.DirectorySeparatorChar = "" Then
+                If Strings.Left(str, 8) = "file:///" And IO.Path.DirectorySeparatorChar = "\" Then
                     image = Mid(str, 9)
                 ElseIf Strings.Left(str, 7) = "file://" Then
                     image = Mid(str, 8)
@@ -451,7 +451,7 @@ Partial Class frmExportieren
             str = Mid(temp, hits + 5, idx - hits - 5)
             ' An empty src ends the whole img scan.
             If Len(str) = 0 Then Exit Do
-            If Strings.Left(str, 8) = "file:///" And IO.Path.DirectorySeparatorChar = "" Then
+            If Strings.Left(str, 8) = "file:///" And IO.Path.DirectorySeparatorChar = "\" Then
                 image = Mid(str, 9)
             ElseIf Strings.Left(str, 7) = "file://" Then
                 image = Mid(str, 8)

@@ -36,7 +36,7 @@ Partial Class frmExportieren
             End If
 
             If tFileName.Length > 0 Then
-                If Strings.Left(tFileName, 8) = "file:///" And IO.Path.DirectorySeparatorChar = "" Then
+                If Strings.Left(tFileName, 8) = "file:///" And IO.Path.DirectorySeparatorChar = "\" Then
                     tFileName1 = Mid(tFileName, 9)
                 ElseIf Strings.Left(tFileName, 7) = "file://" Then
                     tFileName1 = Mid(tFileName, 8)
@@ -153,7 +153,7 @@ Partial Class frmExportieren
                 Exit Do
             End If
 
-            If Strings.Left(tFileName, 8) = "file:///" And IO.Path.DirectorySeparatorChar = "" Then
+            If Strings.Left(tFileName, 8) = "file:///" And IO.Path.DirectorySeparatorChar = "\" Then
                 tFileName1 = Mid(tFileName, 9)
             ElseIf Strings.Left(tFileName, 7) = "file://" Then
                 tFileName1 = Mid(tFileName, 8)
