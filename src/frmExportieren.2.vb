@@ -61,17 +61,18 @@ Partial Friend Class frmExportieren
                     End Select
                 Else 'Wenn eine Endung da ist
                     Select Case Strings.Right(DateiformatListe.SelectedItem, 5)
-                        ' This assumes a three-letter extension after the dot. For example,
-                        ' "buch.txt" becomes "buch" & ".bme" = "buch.bme".
-                        Case "(BME)" : If Strings.Right(.FileName, 4) <> ".bme" Then .FileName = Strings.Left(.FileName, .FileName.Length - 4) & ".bme"
-                        Case "(HTM)" : If Strings.Right(.FileName, 4) <> ".htm" Then .FileName = Strings.Left(.FileName, .FileName.Length - 4) & ".htm"
-                        Case "(TXT)" : If Strings.Right(.FileName, 4) <> ".txt" Then .FileName = Strings.Left(.FileName, .FileName.Length - 4) & ".txt"
-                        Case "(CHM)" : If Strings.Right(.FileName, 4) <> ".chm" Then .FileName = Strings.Left(.FileName, .FileName.Length - 4) & ".chm"
-                        Case "(MHT)" : If Strings.Right(.FileName, 4) <> ".mht" Then .FileName = Strings.Left(.FileName, .FileName.Length - 4) & ".mht"
-                        Case "(ZIP)" : If Strings.Right(.FileName, 4) <> ".zip" Then .FileName = Strings.Left(.FileName, .FileName.Length - 4) & ".zip" 'Freigegeben
-                        ' Five characters are checked for ".epub", but only four are cut before
-                        ' appending it. For example, "buch.txt" becomes "buch.epub".
-                        Case "EPUB)" : If Strings.Right(.FileName, 5) <> ".epub" Then .FileName = Strings.Left(.FileName, .FileName.Length - 4) & ".epub" 'Freigegeben
+                        ' The file name's extension is replaced whatever its length, or added
+                        ' where only a folder name holds the dot. For example, "buch.txt" becomes
+                        ' "buch.bme" and "buch.html" becomes "buch.htm".
+                        Case "(BME)" : If Strings.Right(.FileName, 4) <> ".bme" Then .FileName = IO.Path.ChangeExtension(.FileName, ".bme")
+                        Case "(HTM)" : If Strings.Right(.FileName, 4) <> ".htm" Then .FileName = IO.Path.ChangeExtension(.FileName, ".htm")
+                        Case "(TXT)" : If Strings.Right(.FileName, 4) <> ".txt" Then .FileName = IO.Path.ChangeExtension(.FileName, ".txt")
+                        Case "(CHM)" : If Strings.Right(.FileName, 4) <> ".chm" Then .FileName = IO.Path.ChangeExtension(.FileName, ".chm")
+                        Case "(MHT)" : If Strings.Right(.FileName, 4) <> ".mht" Then .FileName = IO.Path.ChangeExtension(.FileName, ".mht")
+                        Case "(ZIP)" : If Strings.Right(.FileName, 4) <> ".zip" Then .FileName = IO.Path.ChangeExtension(.FileName, ".zip") 'Freigegeben
+                        ' Five characters are checked for ".epub". For example, "buch.txt" becomes
+                        ' "buch.epub".
+                        Case "EPUB)" : If Strings.Right(.FileName, 5) <> ".epub" Then .FileName = IO.Path.ChangeExtension(.FileName, ".epub") 'Freigegeben
                     End Select
                     PfadundDatei.Text = .FileName
                 End If

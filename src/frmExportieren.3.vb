@@ -69,9 +69,11 @@ Partial Friend Class frmExportieren
                                 ' The working folder is the target path without its extension,
                                 ' for example "C:\out\doc.htm" gives "C:\out\doc". A folder of
                                 ' that name is deleted with everything in it before it is
-                                ' created again.
+                                ' created again, but only beside the target of an earlier
+                                ' export; any other folder of that name stops the export.
                                 path = Microsoft.VisualBasic.Left(PfadundDatei.Text, i2 - 1)
                                 If Directory.Exists(path) = True Then
+                                    If File.Exists(PfadundDatei.Text) = False Then Throw New IOException("Der Ordner '" & path & "' existiert bereits.")
                                     Directory.Delete(path, True)
                                 End If
                                 Directory.CreateDirectory(path)
@@ -128,6 +130,7 @@ Partial Friend Class frmExportieren
                                 i2 = InStrRev(PfadundDatei.Text, ".")
                                 path = Microsoft.VisualBasic.Left(PfadundDatei.Text, i2 - 1)
                                 If Directory.Exists(path) = True Then
+                                    If File.Exists(PfadundDatei.Text) = False Then Throw New IOException("Der Ordner '" & path & "' existiert bereits.")
                                     Directory.Delete(path, True)
                                 End If
                                 Directory.CreateDirectory(path)
@@ -239,8 +242,8 @@ Partial Friend Class frmExportieren
                                     Else
                                         datastream = "<html>" & vbCrLf &
                                             "<head>" & vbCrLf &
-                                            "<meta http-equiv=""""Content-Type"""" content=""""text/html; charset=UTF-8"""">" & vbCrLf &
-                                            "<meta http-equiv=""""Content-Language"""" content=""""de-at"""">" & vbCrLf &
+                                            "<meta http-equiv=""Content-Type"" content=""text/html; charset=UTF-8"">" & vbCrLf &
+                                            "<meta http-equiv=""Content-Language"" content=""de-at"">" & vbCrLf &
                                             "<title></title>" & vbCrLf &
                                             "</head>" & vbCrLf &
                                             "<body>" & vbCrLf
@@ -254,8 +257,8 @@ Partial Friend Class frmExportieren
                                         Else
                                             datastream = "<html>" & vbCrLf &
                                                 "<head>" & vbCrLf &
-                                                "<meta http-equiv=""""Content-Type"""" content=""""text/html; charset=UTF-8"""">" & vbCrLf &
-                                                "<meta http-equiv=""""Content-Language"""" content=""""de-at"""">" & vbCrLf &
+                                                "<meta http-equiv=""Content-Type"" content=""text/html; charset=UTF-8"">" & vbCrLf &
+                                                "<meta http-equiv=""Content-Language"" content=""de-at"">" & vbCrLf &
                                                 "<title></title>" & vbCrLf &
                                                 "</head>" & vbCrLf &
                                                 "<body>" & vbCrLf
@@ -263,8 +266,8 @@ Partial Friend Class frmExportieren
                                     Else
                                         datastream = "<html>" & vbCrLf &
                                             "<head>" & vbCrLf &
-                                            "<meta http-equiv=""""Content-Type"""" content=""""text/html; charset=UTF-8"""">" & vbCrLf &
-                                            "<meta http-equiv=""""Content-Language"""" content=""""de-at"""">" & vbCrLf &
+                                            "<meta http-equiv=""Content-Type"" content=""text/html; charset=UTF-8"">" & vbCrLf &
+                                            "<meta http-equiv=""Content-Language"" content=""de-at"">" & vbCrLf &
                                             "<title></title>" & vbCrLf &
                                             "</head>" & vbCrLf &
                                             "<body>" & vbCrLf
@@ -318,6 +321,7 @@ Partial Friend Class frmExportieren
                                 i3 = InStrRev(PfadundDatei.Text, ".")
                                 path = Microsoft.VisualBasic.Left(PfadundDatei.Text, i3 - 1)
                                 If Directory.Exists(path) = True Then
+                                    If File.Exists(PfadundDatei.Text) = False Then Throw New IOException("Der Ordner '" & path & "' existiert bereits.")
                                     Directory.Delete(path, True)
                                 End If
                                 Directory.CreateDirectory(path)

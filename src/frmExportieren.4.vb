@@ -178,6 +178,9 @@ Partial Friend Class frmExportieren
             'Prüfen, ob der Ordner schon existiert, TRUE = Ordner existert nicht. Dann wird der Ordner neu angelegt
             'Achtung: Höhere Funktion Dir()  !!
             'Dateiname filtern und den Pfad speichern
+            ' A name without extension gets ".htm", as in the single-page export, so the folder
+            ' below is the target without ".htm", never the target itself or a parent folder.
+            If IO.Path.GetExtension(PfadundDatei.Text) = "" Then PfadundDatei.Text &= ".htm"
             p = InStrRev(PfadundDatei.Text, ".", -1, CompareMethod.Binary) ' -1 geht auch bis ganz zu Anfang der Zeile, Start jeweils am Ende
             If p = 0 Then
                 Pfad = PfadundDatei.Text
@@ -188,6 +191,8 @@ Partial Friend Class frmExportieren
                 MkDir(Pfad)
             Else 'wenn Ordner schon vorhanden ist, dann diesen Ordner löschen, um auszuschließen, dass durch die letzte Aktion in den Ordner kopierte Dateien
                 'im Ordner verbleiben, beim Zippen jedoch im Zip landen. Insb. relevant bei Helpfile-Dateien, aber auch bei allen zusätzlich erstellten Dateien/Ordner vom BookME-Export-Format
+                ' Only beside the target of an earlier export is the folder the export's own.
+                If System.IO.File.Exists(PfadundDatei.Text) = False Then Throw New System.IO.IOException("Der Ordner '" & Pfad & "' existiert bereits.")
                 System.IO.Directory.Delete(Pfad, True)
                 MkDir(Pfad)
             End If

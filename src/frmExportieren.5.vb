@@ -14,6 +14,8 @@ Partial Class frmExportieren
             Application.DoEvents()
 
             'Pfad vom Kontrollkästchen
+            ' A name without extension gets ".chm", as in the single-page export.
+            If Path.GetExtension(PfadundDatei.Text) = "" Then PfadundDatei.Text &= ".chm"
             pos = InStrRev(PfadundDatei.Text, ".") 'Position des letzen Punktes
 
             'Projektverzeichnis
@@ -31,7 +33,9 @@ Partial Class frmExportieren
             If Dir(Projektverzeichnis, vbDirectory) = "" Then
                 MkDir(Projektverzeichnis)
             Else
-                ' An existing folder with that name is deleted with all its contents.
+                ' An existing folder with that name is deleted with all its contents, but only
+                ' beside the target of an earlier export; any other one stops the export.
+                If File.Exists(PfadundDatei.Text) = False Then Throw New IOException("Der Ordner '" & Projektverzeichnis & "' existiert bereits.")
                 Directory.Delete(Projektverzeichnis, True)
                 MkDir(Projektverzeichnis)
             End If
@@ -182,8 +186,8 @@ Partial Class frmExportieren
                 Else
                     datastream = "<html>" & vbCrLf & _
                                  "<head>" & vbCrLf & _
-                                 "<meta http-equiv=" & Chr(34) & Chr(34) & "Content-Type" & Chr(34) & Chr(34) & " content=" & Chr(34) & Chr(34) & "text/html; charset=UTF-8" & Chr(34) & Chr(34) & ">" & vbCrLf & _
-                                 "<meta http-equiv=" & Chr(34) & Chr(34) & "Content-Language" & Chr(34) & Chr(34) & " content=" & Chr(34) & Chr(34) & "de-at" & Chr(34) & Chr(34) & ">" & vbCrLf & _
+                                 "<meta http-equiv=" & Chr(34) & "Content-Type" & Chr(34) & " content=" & Chr(34) & "text/html; charset=UTF-8" & Chr(34) & ">" & vbCrLf & _
+                                 "<meta http-equiv=" & Chr(34) & "Content-Language" & Chr(34) & " content=" & Chr(34) & "de-at" & Chr(34) & ">" & vbCrLf & _
                                  "<title></title>" & vbCrLf & _
                                  "</head>" & vbCrLf & _
                                  "<body>" & vbCrLf
@@ -199,8 +203,8 @@ Partial Class frmExportieren
                     Else
                         datastream = "<html>" & vbCrLf & _
                                      "<head>" & vbCrLf & _
-                                     "<meta http-equiv=" & Chr(34) & Chr(34) & "Content-Type" & Chr(34) & Chr(34) & " content=" & Chr(34) & Chr(34) & "text/html; charset=UTF-8" & Chr(34) & Chr(34) & ">" & vbCrLf & _
-                                     "<meta http-equiv=" & Chr(34) & Chr(34) & "Content-Language" & Chr(34) & Chr(34) & " content=" & Chr(34) & Chr(34) & "de-at" & Chr(34) & Chr(34) & ">" & vbCrLf & _
+                                     "<meta http-equiv=" & Chr(34) & "Content-Type" & Chr(34) & " content=" & Chr(34) & "text/html; charset=UTF-8" & Chr(34) & ">" & vbCrLf & _
+                                     "<meta http-equiv=" & Chr(34) & "Content-Language" & Chr(34) & " content=" & Chr(34) & "de-at" & Chr(34) & ">" & vbCrLf & _
                                      "<title></title>" & vbCrLf & _
                                      "</head>" & vbCrLf & _
                                      "<body>" & vbCrLf
@@ -209,8 +213,8 @@ Partial Class frmExportieren
                 Else
                     datastream = "<html>" & vbCrLf & _
                                  "<head>" & vbCrLf & _
-                                 "<meta http-equiv=" & Chr(34) & Chr(34) & "Content-Type" & Chr(34) & Chr(34) & " content=" & Chr(34) & Chr(34) & "text/html; charset=UTF-8" & Chr(34) & Chr(34) & ">" & vbCrLf & _
-                                 "<meta http-equiv=" & Chr(34) & Chr(34) & "Content-Language" & Chr(34) & Chr(34) & " content=" & Chr(34) & Chr(34) & "de-at" & Chr(34) & Chr(34) & ">" & vbCrLf & _
+                                 "<meta http-equiv=" & Chr(34) & "Content-Type" & Chr(34) & " content=" & Chr(34) & "text/html; charset=UTF-8" & Chr(34) & ">" & vbCrLf & _
+                                 "<meta http-equiv=" & Chr(34) & "Content-Language" & Chr(34) & " content=" & Chr(34) & "de-at" & Chr(34) & ">" & vbCrLf & _
                                  "<title></title>" & vbCrLf & _
                                  "</head>" & vbCrLf & _
                                  "<body>" & vbCrLf
@@ -416,6 +420,8 @@ Partial Class frmExportieren
             Dim chapt As Int16
 
             'Pfad vom Kontrollkästchen
+            ' A name without extension gets ".zip", as in the single-page export.
+            If Path.GetExtension(PfadundDatei.Text) = "" Then PfadundDatei.Text &= ".zip"
             pos = InStrRev(PfadundDatei.Text, ".") 'Position des letzen Punktes
 
             'Projektverzeichnis
@@ -429,6 +435,9 @@ Partial Class frmExportieren
                 Projektverzeichnis = Strings.Left(PfadundDatei.Text, pos - 1)
             End If
 
+            ' Only a folder beside the target of an earlier export is deleted; any other one stops
+            ' the export.
+            If Directory.Exists(Projektverzeichnis) And Not File.Exists(PfadundDatei.Text) Then Throw New IOException("Der Ordner '" & Projektverzeichnis & "' existiert bereits.")
             If Directory.Exists(Projektverzeichnis) Then Directory.Delete(Projektverzeichnis, True)
             Directory.CreateDirectory(Projektverzeichnis)
             Directory.CreateDirectory(Projektverzeichnis & "\images")

@@ -23,6 +23,8 @@ Partial Class frmExportieren
 
         Try
             Cursor.Current = Cursors.WaitCursor
+            ' A name without extension gets ".epub", as in the single-chapter export.
+            If Path.GetExtension(PfadundDatei.Text) = "" Then PfadundDatei.Text &= ".epub"
             p1 = InStrRev(PfadundDatei.Text, ".")
             If p1 = 0 Then
                 Pfad = PfadundDatei.Text
@@ -32,7 +34,9 @@ Partial Class frmExportieren
                 Pfad = PfadundDatei.Text.Substring(0, p1 - 1)
             End If
             If Directory.Exists(Pfad) Then
-                ' An existing folder with the same name is deleted together with everything in it.
+                ' An existing folder with the same name is deleted together with everything in it,
+                ' but only beside the target of an earlier export; any other one stops the export.
+                If File.Exists(PfadundDatei.Text) = False Then Throw New IOException("Der Ordner '" & Pfad & "' existiert bereits.")
                 Directory.Delete(Pfad, True)
             End If
             Directory.CreateDirectory(Pfad)
@@ -56,17 +60,17 @@ Partial Class frmExportieren
             'content.opf erstellen
             contentbody = My.Resources.epubcontent
             'Titel
-            contentbody = Replace(contentbody, "[Titel]", Path.GetFileNameWithoutExtension(PfadundDatei.Text))
+            contentbody = Replace(contentbody, "[Titel]", maskChar(Path.GetFileNameWithoutExtension(PfadundDatei.Text)))
             'Sprache
             contentbody = Replace(contentbody, "[Sprache]", "de-DE")
             'Datum
             contentbody = Replace(contentbody, "[Datum]", Format(Now, "yyyy-MM-dd"))
             'toc.ncx erstellen
             tocbody = My.Resources.epubtoc
-            tocbody = Replace(tocbody, "[Titel]", Path.GetFileNameWithoutExtension(PfadundDatei.Text))
+            tocbody = Replace(tocbody, "[Titel]", maskChar(Path.GetFileNameWithoutExtension(PfadundDatei.Text)))
             ' This text closes docTitle, so the epubtoc resource must end inside an open docTitle
             ' element.
-            tocbody &= "<text>" & Path.GetFileNameWithoutExtension(PfadundDatei.Text) & "</text>" & vbNewLine & "</docTitle>" & vbNewLine
+            tocbody &= "<text>" & maskChar(Path.GetFileNameWithoutExtension(PfadundDatei.Text)) & "</text>" & vbNewLine & "</docTitle>" & vbNewLine
             playorder += 1
             tocbody &= "<navMap>" & vbNewLine & "<navPoint id=""title"" playOrder=""" & playorder.ToString.Trim & """>" & vbNewLine
             tocbody &= "<navLabel>" & vbNewLine & "<text>Titelseite</text>" & vbNewLine & "</navLabel>" & vbNewLine
@@ -104,7 +108,7 @@ Partial Class frmExportieren
                         If p1 > 0 Then
                             p2 = InStr(p1 + 10, selected, vbNewLine)
                             If p2 > 0 Then
-                                contentbody = Replace(contentbody, "[Copyright]", selected.Substring(p1 + 9, p2 - p1 - 10).Trim)
+                                contentbody = Replace(contentbody, "[Copyright]", maskChar(selected.Substring(p1 + 9, p2 - p1 - 10).Trim))
                             Else
                                 contentbody = Replace(contentbody, "[Copyright]", "")
                             End If
@@ -113,7 +117,7 @@ Partial Class frmExportieren
                         If p1 > 0 Then
                             p2 = InStr(p1 + 9, selected, vbNewLine)
                             If p2 > 0 Then
-                                contentbody = Replace(contentbody, "[Verlag]", selected.Substring(p1 + 8, p2 - p1 - 9).Trim)
+                                contentbody = Replace(contentbody, "[Verlag]", maskChar(selected.Substring(p1 + 8, p2 - p1 - 9).Trim))
                             Else
                                 contentbody = Replace(contentbody, "[Verlag]", "")
                             End If
@@ -122,7 +126,7 @@ Partial Class frmExportieren
                         If p1 > 0 Then
                             p2 = InStr(p1 + 6, selected, vbNewLine)
                             If p2 > 0 Then
-                                contentbody = Replace(contentbody, "[Autor]", selected.Substring(p1 + 5, p2 - p1 - 6).Trim)
+                                contentbody = Replace(contentbody, "[Autor]", maskChar(selected.Substring(p1 + 5, p2 - p1 - 6).Trim))
                             Else
                                 contentbody = Replace(contentbody, "[Autor]", "")
                             End If
@@ -131,7 +135,7 @@ Partial Class frmExportieren
                         If p1 > 0 Then
                             p2 = InStr(p1 + 8, selected, vbNewLine)
                             If p2 > 0 Then
-                                contentbody = Replace(contentbody, "[WebLink]", selected.Substring(p1 + 7, p2 - p1 - 8).Trim)
+                                contentbody = Replace(contentbody, "[WebLink]", maskChar(selected.Substring(p1 + 7, p2 - p1 - 8).Trim))
                             Else
                                 contentbody = Replace(contentbody, "[WebLink]", "")
                             End If
@@ -148,8 +152,8 @@ Partial Class frmExportieren
                                     contentbody = Replace(contentbody, "[Buch-ID]", bid)
                                     tocbody = Replace(tocbody, "[UID]", bid)
                                 Else
-                                    contentbody = Replace(contentbody, "[Buch-ID]", selected.Substring(p1 + 7, p2 - p1 - 8).Trim)
-                                    tocbody = Replace(tocbody, "[UID]", selected.Substring(p1 + 7, p2 - p1 - 8).Trim)
+                                    contentbody = Replace(contentbody, "[Buch-ID]", maskChar(selected.Substring(p1 + 7, p2 - p1 - 8).Trim))
+                                    tocbody = Replace(tocbody, "[UID]", maskChar(selected.Substring(p1 + 7, p2 - p1 - 8).Trim))
                                 End If
                             Else
                                 contentbody = Replace(contentbody, "[Buch-ID]", bid)
@@ -185,10 +189,11 @@ Partial Class frmExportieren
                                     ' The path without quotes starts at 1-based p2 + 5 and has p1
                                     ' - p2 - 5 characters, 10 in the example above.
                                     Bild = Path.GetFileName(RText(cnt).Substring(p2 + 4, p1 - p2 - 5))
-                                    Endung = Path.GetExtension(RText(cnt).Substring(p2 + 4, p1 - p2 - 5))
+                                    Endung = LCase(Path.GetExtension(RText(cnt).Substring(p2 + 4, p1 - p2 - 5)))
                                     If Bild.Length > 0 And Endung.Length > 0 Then
-                                        ' The manifest media type is built from the extension, so
-                                        ' .jpg is mapped to give image/jpeg; .png gives image/png.
+                                        ' The manifest media type is built from the lower-case
+                                        ' extension, so .jpg and .JPG are mapped to give image/jpeg;
+                                        ' .png gives image/png.
                                         If Endung = ".jpg" Then Endung = ".jpeg"
                                         contentbody &= "<item media-type=""image/" & Endung.Substring(1) &
                                             """ href=""images/" & Bild & """ id=""titlepic"" />" & vbNewLine
@@ -198,7 +203,7 @@ Partial Class frmExportieren
                         Else
                             selected = My.Resources.epubTop
                             selected = Replace(selected, "<title></title>", "<title>Titelseite</title>")
-                            selected &= vbNewLine & "<h1>" & Path.GetFileNameWithoutExtension(PfadundDatei.Text) &
+                            selected &= vbNewLine & "<h1>" & maskChar(Path.GetFileNameWithoutExtension(PfadundDatei.Text)) &
                                 "</h1>" & vbNewLine
                             selected &= "<h4>Epub Edition</h4>" & vbNewLine
                             selected &= "<h5>Erstellt mit &copy; BookME</h5>" & vbNewLine
@@ -233,7 +238,7 @@ Partial Class frmExportieren
                             playorder += 1
                             tocbody &= "<navPoint id=""" & selected.Substring(0, 8) &
                                 """ playOrder=""" & playorder.ToString.Trim & """>" & vbNewLine
-                            tocbody &= "<navLabel>" & vbNewLine & "<text>" & Knoten.Text & "</text>" & vbNewLine &
+                            tocbody &= "<navLabel>" & vbNewLine & "<text>" & maskChar(Knoten.Text) & "</text>" & vbNewLine &
                                 "</navLabel>" & vbNewLine
                             tocbody &= "<content src=""" & selected & """/>" & vbNewLine & "</navPoint>" & vbNewLine
                         End If
@@ -269,7 +274,7 @@ Partial Class frmExportieren
                 zipFile.Save(PfadundDatei.Text)
             End Using
             ' The working folder is removed only after a successful save. After an exception it
-            ' stays until the next export deletes it.
+            ' stays, and the next export deletes it only beside the target of an earlier export.
             Directory.Delete(Pfad.Substring(0, Pfad.Length - 1), True)
             Cursor.Current = Cursors.Default
         Catch ex As Exception
@@ -376,7 +381,14 @@ Partial Class frmExportieren
             idx = InStr(hits + 4, temp, ")")
             If idx = 0 Then Exit Do
             str = Mid(temp, hits + 4, idx - hits - 4)
-            image = Replace(str, "%20", " ")
+            If Strings.Left(str, 8) = "file:///" And IO.Path.DirectorySeparatorChar = "\" Then
+                image = Mid(str, 9)
+            ElseIf Strings.Left(str, 7) = "file://" Then
+                image = Mid(str, 8)
+            Else
+                image = str
+            End If
+            image = Replace(image, "%20", " ")
             image = Replace(image, "/", "\")
             idx = InStrRev(image, "\")
             If idx > 0 Then
@@ -412,7 +424,14 @@ Partial Class frmExportieren
             idx = InStr(hits + 4, temp, ")")
             If idx = 0 Then Exit Do
             str = Mid(temp, hits + 4, idx - hits - 4)
-            image = Replace(str, "%20", " ")
+            If Strings.Left(str, 8) = "file:///" And IO.Path.DirectorySeparatorChar = "\" Then
+                image = Mid(str, 9)
+            ElseIf Strings.Left(str, 7) = "file://" Then
+                image = Mid(str, 8)
+            Else
+                image = str
+            End If
+            image = Replace(image, "%20", " ")
             image = Replace(image, "/", "\")
             idx = InStrRev(image, "\")
             If idx > 0 Then

@@ -85,7 +85,14 @@ Partial Class frmExportieren
             tpos1 = InStr(tpos + 4, temp, ")")
             If tpos1 = 0 Then Exit Do
             tFileName = Mid(temp, tpos + 4, tpos1 - tpos - 4)
-            tFileName1 = Replace(tFileName, "%20", " ")
+            If Strings.Left(tFileName, 8) = "file:///" And IO.Path.DirectorySeparatorChar = "\" Then
+                tFileName1 = Mid(tFileName, 9)
+            ElseIf Strings.Left(tFileName, 7) = "file://" Then
+                tFileName1 = Mid(tFileName, 8)
+            Else
+                tFileName1 = tFileName
+            End If
+            tFileName1 = Replace(tFileName1, "%20", " ")
             tFileName1 = Replace(tFileName1, "/", "\")
             tpos2 = InStrRev(tFileName1, "\")
             If tpos2 > 0 Then
@@ -116,7 +123,14 @@ Partial Class frmExportieren
             tpos1 = InStr(tpos + 4, temp, ")")
             If tpos1 = 0 Then Exit Do
             tFileName = Mid(temp, tpos + 4, tpos1 - tpos - 4)
-            tFileName1 = Replace(tFileName, "%20", " ")
+            If Strings.Left(tFileName, 8) = "file:///" And IO.Path.DirectorySeparatorChar = "\" Then
+                tFileName1 = Mid(tFileName, 9)
+            ElseIf Strings.Left(tFileName, 7) = "file://" Then
+                tFileName1 = Mid(tFileName, 8)
+            Else
+                tFileName1 = tFileName
+            End If
+            tFileName1 = Replace(tFileName1, "%20", " ")
             tFileName1 = Replace(tFileName1, "/", "\")
             tpos2 = InStrRev(tFileName1, "\")
             If tpos2 > 0 Then
@@ -205,6 +219,9 @@ Partial Class frmExportieren
             If tpos1 > 0 Then
                 tFileName = Mid(temp, tpos + 13, tpos1 - tpos - 13)
                 tFileName1 = Replace(tFileName, "%20", " ")
+                ' "file:///C:/x.pdf" leaves a "/" before the drive, which Windows drops; on this
+                ' platform "file:///tmp/x.pdf" keeps it as the root.
+                If Strings.Left(tFileName1, 1) = "/" And IO.Path.DirectorySeparatorChar = "\" Then tFileName1 = Mid(tFileName1, 2)
                 tFileName1 = Replace(tFileName1, "/", "\")
                 tpos2 = InStrRev(tFileName1, "\")
                 If tpos2 > 0 Then
@@ -255,6 +272,9 @@ Partial Class frmExportieren
             If tpos1 > 0 Then
                 tFileName = Mid(temp, tpos + 13, tpos1 - tpos - 13)
                 tFileName1 = Replace(tFileName, "%20", " ")
+                ' "file:///C:/x.pdf" leaves a "/" before the drive, which Windows drops; on this
+                ' platform "file:///tmp/x.pdf" keeps it as the root.
+                If Strings.Left(tFileName1, 1) = "/" And IO.Path.DirectorySeparatorChar = "\" Then tFileName1 = Mid(tFileName1, 2)
                 tFileName1 = Replace(tFileName1, "/", "\")
                 tpos2 = InStrRev(tFileName1, "\")
                 If tpos2 > 0 Then
@@ -389,9 +409,9 @@ Partial Class frmExportieren
         If tpos > 0 Then
             EpubText = My.Resources.epubTop
             ' The epubTop resource must contain an empty <title></title> for the title to be set.
-            EpubText = Replace(EpubText, "<title></title>", "<title>" + Titel + "</title>")
+            EpubText = Replace(EpubText, "<title></title>", "<title>" + maskChar(Titel) + "</title>")
 
-            EpubText = EpubText & vbCrLf & "<h4>" & Titel & "</h4>" & vbCrLf & HtmlText.Substring(tpos - 1)
+            EpubText = EpubText & vbCrLf & "<h4>" & maskChar(Titel) & "</h4>" & vbCrLf & HtmlText.Substring(tpos - 1)
 
             EpubText = Replace(EpubText, "target=""_blank""", "")
             EpubText = Replace(EpubText, "target=_blank", "")

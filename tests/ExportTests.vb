@@ -122,6 +122,18 @@ Public Class ExportTests
         Assert.Contains("href=""bme00003.htm""", Chapter)
         Assert.Contains("Anzahl der Bilder: 1", Said)
         Assert.Contains("fehlt.png", File.ReadAllText(Out("buch.htm - fehlende Dateien.txt")))
+        ' A name without extension gets ".htm" beside its folder; a folder that no export made stays.
+        For Each Kept In {"a/brief.txt", "eigen/brief.txt"}
+            Directory.CreateDirectory(Path.GetDirectoryName(Out(Kept)))
+            File.WriteAllText(Out(Kept), "")
+        Next
+        File.Delete(Out("eigen.htm"))
+        If Directory.Exists(Out("a.b")) Then Directory.Delete(Out("a.b"), True)
+        Directory.CreateDirectory(Out("a.b"))
+        Export(3, "HTM", "a.b/buch")
+        Assert.True(File.Exists(Out("a.b/buch.htm")) And File.Exists(Out("a.b/buch/toc.htm")))
+        Assert.Contains("existiert bereits", Export(3, "HTM", "eigen"))
+        Assert.True(File.Exists(Out("a/brief.txt")) And File.Exists(Out("eigen/brief.txt")))
     End Sub
 
     <Fact>
@@ -180,10 +192,10 @@ Public Class ExportTests
     Public Sub EpubBookFromEbookTemplate()
         Open(Book("ebook.bme",
             "E-Book", "K000000", "K000011", "<!-- epub --><p>Anleitung</p>",
-            "Impressum", "K000011", "K000023", "<!-- epub-Impressum --><p>Autor: Anna</p><p>ISBN-Nr: 978-3</p>",
+            "Impressum", "K000011", "K000023", "<!-- epub-Impressum --><p>Autor: Anna</p><p>Verleger: Bauer & Söhne</p><p>ISBN-Nr: 978-3</p>",
             "Titelbild", "K000011", "K000033", "<!-- epub-Titelbild --><p>" & Pic("bild.png") & "</p>",
             "Eins", "K000011", "K000042", "<!-- epub-Kapitel --><P>Erstes " & Pic("bild.png") & " <A href=""bookme:{{00005}}"">zwei</A></P>",
-            "Zwei", "K000011", "K000052", "<!-- epub-Kapitel --><p>Zweites</p>"))
+            "Zwei & <2>", "K000011", "K000052", "<!-- epub-Kapitel --><p>Zweites</p>"))
         Export(3, "EPUB", "ebook.epub")
         Dim Epub As String = Out("ebook.epub")
         Dim Names As List(Of String) = Entries(Epub)
@@ -201,6 +213,37 @@ Public Class ExportTests
         Assert.Contains("<title>Eins</title>", Chapter)
         Assert.Contains("href=""bme00005.htm""", Chapter)
         Assert.Contains("src=""images/bild.png""", Chapter)
+        Assert.Contains("<title>Zwei &amp; &lt;2&gt;</title>", ZipText(Epub, "bme00005.htm"))
+        ' A name without extension, with "&", in a folder with a dot: the files around stay, the XML parses.
+        Directory.CreateDirectory(Out("a"))
+        File.WriteAllText(Out("a/brief.txt"), "")
+        If Directory.Exists(Out("a.b")) Then Directory.Delete(Out("a.b"), True)
+        Directory.CreateDirectory(Out("a.b"))
+        Export(3, "EPUB", "a.b/Buch & Co")
+        Assert.True(File.Exists(Out("a/brief.txt")))
+        For Each Name In {"content.opf", "toc.ncx"}
+            Call New Xml.XmlDocument().LoadXml(ZipText(Out("a.b/Buch & Co.epub"), Name))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub BrowseReplacesTheExtensionWhateverItsLength()
+        Open(Standard())
+        Dim Started = UiAsync(Sub() Window.ExportierenToolStripMenuItem.PerformClick())
+        Dim Wizard = CType(WaitForm("frmExportieren"), frmExportieren)
+        Ui(Sub()
+               Wizard.WeiterButton.PerformClick()
+               Wizard.DateiformatListe.SelectedIndex = 1
+               Wizard.WeiterButton.PerformClick()
+           End Sub)
+        For Each Chosen In {"seite.html", "seite.epub"}
+            Dim Browse = UiAsync(Sub() Wizard.DurchsuchenButton.PerformClick())
+            ChooseFile("Durchsuchen", Out(Chosen))
+            Finish(Browse)
+            Assert.Equal(Out("seite.htm"), Ui(Function() Wizard.PfadundDatei.Text))
+        Next
+        Ui(Sub() Wizard.AbbrechenButton.PerformClick())
+        Finish(Started)
     End Sub
     ' The rules beneath the export: private members of a wizard made on the program's thread.
     Private Shared Function Run(Wizard As frmExportieren, Name As String, ParamArray Args As Object()) As Object
