@@ -217,8 +217,8 @@ Module Module1
         ' The first digit of Standardschrift is a 1-based size index and the last digit a 0-based
         ' name index, so "24" picks FontSizes(1) and FontNames(4).
         LeereSeite = "<html>" & vbCrLf & "<head>" & vbCrLf & _
-            "<meta http-equiv=""""Content-Type"""" content=""""text/html; charset=UTF-8"""">" & vbCrLf & _
-            "<meta http-equiv=""""Content-Language"""" content=""""de-at"""">" & vbCrLf & "<title></title>" & _
+            "<meta http-equiv=""Content-Type"" content=""text/html; charset=UTF-8"">" & vbCrLf & _
+            "<meta http-equiv=""Content-Language"" content=""de-at"">" & vbCrLf & "<title></title>" & _
             vbCrLf & "</head>" & vbCrLf & _
             "<body style=""font-size:" & FontSizes(CInt(Val(Left(Standardschrift, 1)) - 1)) & "pt; font-family:" & FontNames(CInt(Val(Right(Standardschrift, 1)))) & """>" & vbCrLf & _
             "<p>Hier Text eingeben...</p>" & vbCrLf & _

@@ -199,7 +199,7 @@ Partial Public Class frmMain
 
         NextAnchor += 1
         Dim Range = WebBrowser1.Document.DomDocument.selection.createRange()
-        Dim OutText As String = "<A class=bmeAnchor name=bookme_anchor" & NextAnchor.ToString.TrimStart & ">" & Range.Text & "</A>"
+        Dim OutText As String = "<A class=bmeAnchor name=bookme_anchor" & NextAnchor.ToString.TrimStart & ">" & Replace(Replace(Replace(Range.Text, "&", "&amp;"), "<", "&lt;"), ">", "&gt;") & "</A>"
         Range.pasteHTML(OutText)
         While WebBrowser1.ReadyState <> Windows.Forms.WebBrowserReadyState.Complete
             Application.DoEvents()

@@ -523,7 +523,7 @@ Partial Public Class frmMain
             Dokumenttext = "<A href=" & Chr(34) & "bookme:" & "{{" & Format(LinkNumber, "00000") & "}}" & Chr(34) & ">" & LinkText & "</A>"
         Else
             'Markierten Text formatieren
-            Dokumenttext = "<A href=" & Chr(34) & "bookme:" & "{{" & Format(LinkNumber, "00000") & "}}" & Chr(34) & ">" & objRange.Text & "</A>"
+            Dokumenttext = "<A href=" & Chr(34) & "bookme:" & "{{" & Format(LinkNumber, "00000") & "}}" & Chr(34) & ">" & Replace(Replace(Replace(objRange.Text, "&", "&amp;"), "<", "&lt;"), ">", "&gt;") & "</A>"
         End If
         objRange.pasteHTML(Dokumenttext)
         Do Until WebBrowser1.ReadyState = WebBrowserReadyState.Complete
@@ -791,14 +791,23 @@ Partial Public Class frmMain
         SelNode = TreeView1.SelectedNode 'Ziel
         If SelNode Is Nothing Then Exit Sub
 
-        ' The node is detached before it is added again, because a TreeNode can belong to only one
-        ' collection at a time.
-        dropNode.Remove()
+        ' A target that is the node itself or lies below it leaves the node where it is: detached,
+        ' it could not be added into its own subtree, and the subtree would be lost.
+        Dim Ziel As TreeNode = SelNode
+        Do Until Ziel Is Nothing OrElse Ziel Is dropNode
+            Ziel = Ziel.Parent
+        Loop
 
-        If SelNode.SelectedImageIndex = 3 Or SelNode.SelectedImageIndex = 4 Then '3-ROOT oder 4-Kapitel
-            SelNode.Nodes.Add(dropNode)
-        ElseIf SelNode.SelectedImageIndex = 5 Then '5->Dokument
-            SelNode.Parent.Nodes.Insert(SelNode.Index, dropNode)
+        If Ziel Is Nothing Then
+            ' The node is detached before it is added again, because a TreeNode can belong to only one
+            ' collection at a time.
+            dropNode.Remove()
+
+            If SelNode.SelectedImageIndex = 3 Or SelNode.SelectedImageIndex = 4 Then '3-ROOT oder 4-Kapitel
+                SelNode.Nodes.Add(dropNode)
+            ElseIf SelNode.SelectedImageIndex = 5 Then '5->Dokument
+                SelNode.Parent.Nodes.Insert(SelNode.Index, dropNode)
+            End If
         End If
 
         dropNode.EnsureVisible()

@@ -390,7 +390,7 @@ Partial Public Class frmMain
                 End If
                 If WebBrowser1.Document.DomDocument.queryCommandIndeterm("FontSize") = True Then
                     ToolStripComboBox2.Enabled = False
-                Else
+                ElseIf (Three >= 1 And Three <= 7) Then
                     ToolStripComboBox2.Enabled = True
                 End If
             End If

@@ -64,7 +64,7 @@ Partial Public Class frmMain
             LinkNumber = RTextPtr
             LinkText = TreeView1.SelectedNode.Text
         Else
-            If ListView1.SelectedItems Is Nothing Then
+            If ListView1.SelectedItems.Count = 0 Then
                 Exit Sub
             End If
             If EditorActive Then RTextUpdate()
@@ -247,7 +247,7 @@ Partial Public Class frmMain
                 If Err.Number = 0 Then
                     'Die Datei muss <HTML> und <BODY> Anweisungen enthalten und
                     'darf keine <IFRAME>-Anweisung enthalten
-                    If Not MyString.ToLower.Contains("<html>") And Not MyString.ToLower.Contains("<body") Then
+                    If Not MyString.ToLower.Contains("<html") Or Not MyString.ToLower.Contains("<body") Then
                         MsgBox("Die Datei enthält keine <html> und <body>-Instruktionen" & vbCr & "und kann daher nicht importiert werden.", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, "Hinweis")
                         Exit Sub
                     Else
@@ -401,7 +401,10 @@ Partial Public Class frmMain
     '#####################################################################################################
     Private Sub NurTextEinfügenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles NurTextEinfügenToolStripMenuItem.Click
         'nur Text aus der Zwischenablage einfügen und alle Hyperlinks entfernen
+        ' Paste takes no text argument; the clipboard is set to its plain text first, as the
+        ' e-book paste does, so the formatted content with its links is not pasted.
         TextBox1.Text = Clipboard.GetText()
+        If TextBox1.Text.Length > 0 Then Clipboard.SetText(TextBox1.Text)
         WebBrowser1.Document.ExecCommand("Paste", False, TextBox1.Text)
         While WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
             Application.DoEvents()

@@ -468,8 +468,8 @@ Partial Public Class frmMain
 
     Private Sub ToolStripButtonErweitern_Click(sender As Object, e As EventArgs) Handles ToolStripButtonErweitern.Click
         On Error Resume Next
-        ' If the root has exactly one descendant, there is nothing to expand or collapse.
-        If TreeView1.Nodes(0).GetNodeCount(True) = 1 Then Exit Sub
+        ' If the root has no descendant, there is nothing to expand or collapse.
+        If TreeView1.Nodes(0).GetNodeCount(True) = 0 Then Exit Sub
         TreeView1.BeginUpdate()
         Dim objNode As TreeNode
         For Each objNode In TreeView1.Nodes
@@ -481,7 +481,7 @@ Partial Public Class frmMain
 
     Private Sub ToolStripButtonReduzieren_Click(sender As Object, e As EventArgs) Handles ToolStripButtonReduzieren.Click
         On Error Resume Next
-        If TreeView1.Nodes(0).GetNodeCount(True) = 1 Then Exit Sub
+        If TreeView1.Nodes(0).GetNodeCount(True) = 0 Then Exit Sub
         ' The root is selected first so the selection is not left inside a branch that is about to
         ' collapse. DoEvents lets the selection change be processed before the update starts.
         TreeView1.SelectedNode = TreeView1.Nodes(0) : Application.DoEvents()

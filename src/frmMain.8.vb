@@ -29,12 +29,13 @@ Partial Public Class frmMain
                 SearchSucess = False
                 ' Only the first selected item whose text is found gets highlighted and scrolled
                 ' to; the Exit Sub below ends the loop at that point.
-                AllLists = WebBrowser1.Document.DomDocument.body.createtextrange
                 ' DoEvents lets the browser finish loading while this handler is still running.
                 ' Other events, including another click, can run inside this loop.
                 While WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
                     Application.DoEvents()
                 End While
+                ' The range is taken from the loaded page, not from the one it replaces.
+                AllLists = WebBrowser1.Document.DomDocument.body.createtextrange
                 ' These are findText flags with a count of 1: 2 alone matches whole words, 4 alone
                 ' matches case, and 6 is 2 + 4 for both.
                 If AuswahlGS1 And AuswahlGS2 Then
@@ -105,6 +106,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             MsgBox("Keine Überprüfung auf Programm-Update möglich." & vbCrLf & vbCrLf &
                                     "Systemmeldung: " & ex.Message)
+            If sResp IsNot Nothing Then sResp.Close()
             sResp = Nothing
         End Try
     End Sub

@@ -59,7 +59,8 @@ Partial Public Class frmMain
             Else
 
                 Dim S As String = WebBrowser1.Document.ActiveElement.OuterHtml
-                Dim I As Integer = InStr(S, """")
+                ' The address is the first quoted value from href= on, not that of an attribute before it.
+                Dim I As Integer = InStr(InStr(LCase(S), "href=") + 1, S, """")
                 If I = 0 Then
                     MsgBox("Der Hyperlink enthält keine gültige Adresse.")
                     Exit Sub
@@ -172,8 +173,10 @@ Errhandler:
             Exit Sub
         End If
 
-        If EditorActive = False Then
-            If e.KeyCode = Keys.Delete Then
+        ' A picture can be selected only in the editor, so Delete on it is handled there; outside
+        ' the editor nothing else is done here.
+        If EditorActive = False Or e.KeyCode = Keys.Delete Then
+            If e.KeyCode = Keys.Delete And EditorActive Then
                 If WebBrowser1.Document.DomDocument.selection.type = "Control" Then
                     e.IsInputKey = True
                     Dim cntrl = WebBrowser1.Document.DomDocument.selection.createRange
@@ -191,7 +194,13 @@ Errhandler:
                                     If Strings.Left(LCase(Pic), 5) = "file:" Or Mid(Pic, 2, 1) = ":" Or Strings.Left(Pic, 1) = IO.Path.DirectorySeparatorChar Then
                                         If MsgBox("Soll das Bild '" & Pic & "'" & vbCr & "zur weiteren Verwendung gespeichert bleiben?", _
                                                   MsgBoxStyle.YesNo Or MsgBoxStyle.Information) = MsgBoxResult.No Then
-                                            Kill(Pic)
+                                            ' A file URL names the file after its scheme, as in the exports.
+                                            If Strings.Left(LCase(Pic), 8) = "file:///" And IO.Path.DirectorySeparatorChar = "\" Then
+                                                Pic = Mid(Pic, 9)
+                                            ElseIf Strings.Left(LCase(Pic), 7) = "file://" Then
+                                                Pic = Mid(Pic, 8)
+                                            End If
+                                            Kill(Replace(Pic, "%20", " "))
                                         End If
                                     End If
                                 End If

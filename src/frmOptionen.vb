@@ -374,10 +374,10 @@ Friend Class frmOptionen
                 ComboBox1.SetBounds(Label1.Width + 21, 30, ComboBox1.Width, ComboBox1.Height)
                 ComboBox1.Visible = True
 
-                ' Selects the entry for the saved interval; a value not in the list leaves the
-                ' selection as it was. Setting the index raises Combobox1_SelectedIndexChanged and
-                ' so sets ZwMinuten.
-                Select Case Val(Minuten)
+                ' Selects the entry for the working interval, so a change not yet applied is kept
+                ' when the page is shown again; a value not in the list leaves the selection as it
+                ' was. Setting the index raises Combobox1_SelectedIndexChanged and so sets ZwMinuten.
+                Select Case Val(ZwMinuten)
                     Case 0
                         ComboBox1.SelectedIndex = 0
                     Case 5

@@ -78,11 +78,13 @@ Partial Friend Class frmSuchenErsetzen
 	End Sub
 	
 	Private Sub ErsetzenButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ErsetzenButton.Click
-		' Found ensures range still holds the last hit, so nothing is pasted without one.
+		' Found ensures range still holds the last hit, so nothing is pasted without one; a pasted
+		' hit is used up, so a second click pastes nothing.
 		If Found Then
 			SaveIt = True
 			Repltext = Text2.Text
             range.pasteHTML(Repltext)
+            Found = False
         End If
     End Sub
 	

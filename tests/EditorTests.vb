@@ -427,6 +427,7 @@ Public Class EditorTests
            End Sub)
         Assert.Equal("Wort", Ui(Function() Window.WebBrowser1.Document.DomDocument.selection.createRange().text))
         Ui(Sub() d.ErsetzenButton.PerformClick())
+        Ui(Sub() d.ErsetzenButton.PerformClick())                          ' the hit is used up
         Assert.Contains("<p>Ein Satz, ein wort, Wortlaut.</p>", Html)
         Dim Searching = UiAsync(Sub()
                                     Raise(d.Check2, "OnClick", EventArgs.Empty)
@@ -553,11 +554,11 @@ Public Class EditorTests
     End Function
 
     <Fact>
-    Public Sub DeleteSelectedPictureOutsideEditMode()
+    Public Sub DeleteSelectedPictureInEditMode()
         Dim Picture As String = Path.Combine(AppHost.Folder, "Weg.png")
         Dim Tag As String = "<img src=""" & Picture & """>"
         Call New Bitmap(4, 4).Save(Picture)
-        Show(Page.Replace("Ein Wort", Tag & "Ein Wort"))
+        Edit(Page.Replace("Ein Wort", Tag & "Ein Wort"))
         Dim Deleting = UiAsync(Sub()
                                    Dim Box = CType(Window.WebBrowser1.Controls(0), TextBox)
                                    Box.Select(Box.Text.IndexOf(Tag), Tag.Length)
@@ -565,8 +566,7 @@ Public Class EditorTests
                                End Sub)
         Assert.Equal("Soll das Bild '" & Picture & "'" & vbCr & "zur weiteren Verwendung gespeichert bleiben?", Answer("No"))
         Finish(Deleting)
-        ' outside edit mode the engine deletes nothing (Delete acts in design mode only)
-        Assert.Contains(Tag & "Ein Wort", Html)
+        Assert.DoesNotContain(Tag, Html)
         Assert.False(File.Exists(Picture))
     End Sub
 

@@ -235,6 +235,11 @@ Public Class TreeTests
                Run("TreeView1_DragDrop", Window.TreeView1, New DragEventArgs(New DataObject(Find("Marmor")), 9, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
                Assert.Equal("Marmor,Hund,Katze,Granit", Names(Find("Tiere")))
                Assert.Same(Find("Marmor"), Window.TreeView1.SelectedNode)
+               For Each Target In {"Tiere", "Hund"}                          ' onto itself or below it: stays
+                   Window.TreeView1.SelectedNode = Find(Target)
+                   Run("TreeView1_DragDrop", Window.TreeView1, New DragEventArgs(New DataObject(Find("Tiere")), 9, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+                   Assert.Equal("Tiere,Steine|Marmor,Hund,Katze,Granit", Names(Window.TreeView1.Nodes(0)) & "|" & Names(Find("Tiere")))
+               Next
            End Sub)
     End Sub
 
