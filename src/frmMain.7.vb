@@ -229,8 +229,12 @@ Partial Public Class frmMain
             FSize = WebBrowser1.Document.DomDocument.queryCommandValue("FontSize") - 1
         End If
         ' The reported color has red in the low byte. Swapping bytes 0 and 2 puts it in the order
-        ' Color.FromArgb reads, so 0x000000FF becomes 0x00FF0000, which is red.
-        Dim FColor As Int32 = WebBrowser1.Document.DomDocument.queryCommandValue("ForeColor")
+        ' Color.FromArgb reads, so 0x000000FF becomes 0x00FF0000, which is red. A selection with
+        ' mixed colors reports DBNull, and the dialog then starts at black.
+        Dim FColor As Int32
+        If WebBrowser1.Document.DomDocument.queryCommandValue("ForeColor") IsNot DBNull.Value Then
+            FColor = WebBrowser1.Document.DomDocument.queryCommandValue("ForeColor")
+        End If
         Dim bytecolor As Byte() = BitConverter.GetBytes(FColor)
         Dim nbyte As Byte = bytecolor(0)
         bytecolor(0) = bytecolor(2)
@@ -250,9 +254,8 @@ Partial Public Class frmMain
         FontD.Font = New Font(WebBrowser1.Document.DomDocument.queryCommandValue("FontName").ToString, FontSizes(FSize), _
                                 FontStyle.Regular Or tempBold Or tempItalic)
         FontD.ShowColor = True
-        ' The dialog result is not checked, so the values the dialog closes with are always
-        ' applied.
-        FontD.ShowDialog()
+        ' Cancel leaves the selection as it is.
+        If FontD.ShowDialog() <> DialogResult.OK Then Exit Sub
         ' Bold and Italic are toggle commands, so formatting is cleared first. That way the
         ' toggles below switch the styles on from a plain state instead of flipping existing ones
         ' off.
@@ -302,6 +305,7 @@ Partial Public Class frmMain
     Private Sub PicInsert()
         Dim path As String, filename As String
         Dim stinsert As String
+        Dim nr As Integer
         ' PfadBilder is expected to end in one separator character, which is dropped to get the
         ' folder. Here this runs outside the Try, so an empty PfadBilder raises an error to the
         ' caller.
@@ -312,14 +316,20 @@ Partial Public Class frmMain
                 MsgBox("Folgendes Verzeichnis wird für das Speichern von Bildern angelegt:" & vbNewLine & vbNewLine & path, MsgBoxStyle.Information, "Hinweis")
                 fs.CreateDirectory(path)
             End If
-            ' The name is stamped only to the second, so two pastes within the same second get the
-            ' same file name.
+            ' The name is stamped to the second. A name already taken, as by a second paste within
+            ' the same second, gets a running number, so B20240131120000_2.jpg follows.
             filename = "B" + Format(Now, "yyyyMMdd") + Format(Now, "HHmmss") + ".jpg"
+            nr = 1
+            Do While fs.FileExists(path & IO.Path.DirectorySeparatorChar & filename)
+                nr += 1
+                filename = Strings.Left(filename, 15) & "_" & nr & ".jpg"
+            Loop
             path = path & IO.Path.DirectorySeparatorChar & filename
             ' The clipboard image passes through PictureBox3 to be saved as JPEG and is released
             ' straight after.
             PictureBox3.Image = Clipboard.GetImage
             PictureBox3.Image.Save(path, System.Drawing.Imaging.ImageFormat.Jpeg)
+            PictureBox3.Image.Dispose()
             PictureBox3.Image = Nothing
             stinsert = "<img src=""" & path & """ border=""0"" >"
             If WebBrowser1.Document.DomDocument.selection IsNot Nothing Then
@@ -382,7 +392,7 @@ Partial Public Class frmMain
                             ' A src starting with "file:", with a drive letter such as "C:" or with
                             ' the platform's separator is already local and left unchanged.
                             If LCase(Strings.Left(tstr, 5)) <> "file:" And Mid(tstr, 2, 1) <> ":" And Strings.Left(tstr, 1) <> IO.Path.DirectorySeparatorChar Then
-                                If LCase(Strings.Left(tstr, 5)) <> "http:" Then
+                                If LCase(Strings.Left(tstr, 5)) <> "http:" And LCase(Strings.Left(tstr, 6)) <> "https:" Then
                                     ' The base web address is asked for only once per run. An
                                     ' empty answer stops the scan, but links already rewritten are
                                     ' still written back.
@@ -394,7 +404,7 @@ Partial Public Class frmMain
                                         If WebAdresse.Length = 0 Then Exit Do
                                     End If
                                     tstr = WebAdresse & "/" & tstr
-                                    If tstr.ToLower.StartsWith("http://") = False Then tstr = "http://" & tstr
+                                    If tstr.ToLower.StartsWith("http://") = False And tstr.ToLower.StartsWith("https://") = False Then tstr = "http://" & tstr
                                 End If
                                 linkadr = PicDownload(tstr)
                                 ' PicDownload marks a failure with the "!Fehler!" prefix followed
@@ -408,9 +418,14 @@ Partial Public Class frmMain
                                 ' r2 is the position of the opening quote and p2 the position of
                                 ' the closing quote, so only the text between them is replaced.
                                 TextBox1.Text = Strings.Left(TextBox1.Text, r2) & tstr & Mid(TextBox1.Text, p2)
+                                ' The next search starts at the new closing quote.
+                                r1 = r2 + Len(tstr) + 1
                                 cnt += 1
                             End If
                         End If
+                    Else
+                        ' No src follows, so no later image has one to rewrite.
+                        Exit Do
                     End If
                 End If
 naechster1:
@@ -433,16 +448,19 @@ naechster1:
                 MsgBox(errstr, MsgBoxStyle.Information, "Hinweis")
             End If
         Catch ex As Exception
+            TextBox1.Text = texta
             MsgBox("Beim Herunterladen und neu verlinken der Bilder ist ein Fehler aufgetreten.", MsgBoxStyle.Information, "Hinweis")
         End Try
     End Sub
     ''' <summary>
-    ''' This returns the saved file name, which is the last "/" segment of the address. It returns
-    ''' an empty string when the address ends in "/", or "!Fehler!" plus the message on any failure.
+    ''' This returns the saved file name, which is the last "/" or "\" segment of the address, with a
+    ''' running number where the picture folder already holds that name. It returns an empty
+    ''' string when the address ends in "/", or "!Fehler!" plus the message on any failure.
     ''' </summary>
     Public Function PicDownload(ByVal LinkAddress As String) As String
-        Dim tstr As String, fstr As String
+        Dim tstr As String, fstr As String, fname As String
         Dim pfad As String
+        Dim nr As Integer
         tstr = Trim(LinkAddress)
         Try
             Dim SplitWebAdress() As String
@@ -452,14 +470,21 @@ naechster1:
                 MsgBox("Folgendes Verzeichnis wird für das Speichern von Bildern angelegt:" & vbNewLine & vbNewLine & pfad, MsgBoxStyle.Information, "Hinweis")
                 fs.CreateDirectory(pfad)
             End If
-            SplitWebAdress = Split(LinkAddress, "/")
+            SplitWebAdress = Split(Replace(LinkAddress, "\", "/"), "/")
             If Len(SplitWebAdress(UBound(SplitWebAdress))) > 0 Then
                 fstr = SplitWebAdress(UBound(SplitWebAdress))
             Else
                 fstr = ""
                 Return (fstr)
             End If
-            If tstr.ToLower.StartsWith("http://") = False Then tstr = "http://" & tstr
+            ' A name already taken, as by a picture of the same name from another folder, gets a
+            ' running number before its ending, so "bild_2.png" follows "bild.png".
+            fname = fstr : nr = 1
+            Do While fs.FileExists(pfad & IO.Path.DirectorySeparatorChar & fstr)
+                nr += 1
+                fstr = IO.Path.GetFileNameWithoutExtension(fname) & "_" & nr & IO.Path.GetExtension(fname)
+            Loop
+            If tstr.ToLower.StartsWith("http://") = False And tstr.ToLower.StartsWith("https://") = False Then tstr = "http://" & tstr
             Dim webClient As New Net.WebClient
             Dim imageStream As New MemoryStream(webClient.DownloadData(tstr))
             PictureBox3.Image = Image.FromStream(imageStream)
@@ -474,7 +499,9 @@ naechster1:
                     PictureBox3.Image.Save(pfad & IO.Path.DirectorySeparatorChar & fstr, System.Drawing.Imaging.ImageFormat.Jpeg)
                 End If
             End If
+            PictureBox3.Image.Dispose()
             PictureBox3.Image = Nothing
+            imageStream.Dispose() : webClient.Dispose()
         Catch ex As Exception
             fstr = "!Fehler!" & ex.Message
         End Try
@@ -507,10 +534,14 @@ naechster1:
         If Len(txt) >= 2 Then
             If Strings.Right(txt, 2) = vbNewLine Then txt = Strings.Left(txt, Len(txt) - 2)
         End If
-        ' A hit ending at the last character counts as a whole word without checking the character
-        ' before it.
+        ' A hit ending at the last character needs only the character before it in Satzzeichen,
+        ' or none at the start.
         If FoundPos + Länge - 1 = Len(txt) Then
-            Checkit = True
+            If FoundPos = 1 OrElse InStr(Satzzeichen, Mid(txt, FoundPos - 1, 1)) > 0 Then
+                Checkit = True
+            Else
+                Checkit = False
+            End If
         Else
             ' A hit at the start needs only the following character to be in Satzzeichen.
             If FoundPos = 1 And Len(txt) >= FoundPos + Länge Then

@@ -181,6 +181,14 @@ Public Class EditorTests
                           "<body bgcolor=""#00FF00"">", "<font size=""5"">Dreizehn</font>"}
             Assert.Contains(Part, Result)
         Next
+        Dim Cancelled = UiAsync(Sub()                                        ' Cancel leaves the selection as it was
+                                    Mark("Zwoelf")
+                                    Window.Schrift2ToolStripMenuItem1.PerformClick()
+                                End Sub)
+        Dialog = WaitForm("Font")
+        Ui(Sub() AllControls(Dialog).OfType(Of Button)().First(Function(b) b.Text = "Cancel").PerformClick())
+        Finish(Cancelled)
+        Assert.Equal(Result, Html)
         Click(Window.SchriftformatierungEntfernenToolStripMenuItem, "Eins")
         Assert.Contains("<p>Eins <i>Zwei</i>", Html)
         Ui(Sub() Window.AllesMarkierenToolStripMenuItem.PerformClick())
@@ -498,17 +506,19 @@ Public Class EditorTests
         Finish(Refused)
         Assert.Contains("<p>Ein Wort, ein wort, Wortlaut.</p>", Html)
         File.Delete(Path.Combine(AppHost.Folder, "bild.png"))
-        Dim Address As String = Serve(1)
-        Dim Started = Import(Path.Combine(AppHost.Folder, "Import.htm"), "<html><head><title>[Titel]</title></head><body><p>[Jahr]</p><img src=""bilder/bild.png""></body></html>")
+        File.Delete(Path.Combine(AppHost.Folder, "zwei.png"))
+        Dim Address As String = Serve(2)
+        Dim Started = Import(Path.Combine(AppHost.Folder, "Import.htm"), "<html><head><title>[Titel]</title></head><body><p>[Jahr]</p><img src=""bilder/bild.png""><img src=""bilder\zwei.png""></body></html>")
         Dim Asked = WaitForm("frmWebAdresse")
         Ui(Sub()
                AllControls(Asked).OfType(Of TextBox)().First().Text = Address
                AllControls(Asked).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
            End Sub)
         Finish(Started)
-        Assert.Equal("<html><head><title>Einleitung</title></head><body><p>" & Year(Now) & "</p><img src=""file://" & AppHost.Folder & "/bild.png""></body></html>", Html)
+        Assert.Equal("<html><head><title>Einleitung</title></head><body><p>" & Year(Now) & "</p><img src=""file://" & AppHost.Folder & "/bild.png"">" &
+                     "<img src=""file://" & AppHost.Folder & "/zwei.png""></body></html>", Html)   ' a "\" path too lands in the picture folder
         Assert.Equal(Html, RText(RTextPtr))
-        Assert.True(File.Exists(Path.Combine(AppHost.Folder, "bild.png")))
+        Assert.True(File.Exists(Path.Combine(AppHost.Folder, "bild.png")) AndAlso File.Exists(Path.Combine(AppHost.Folder, "zwei.png")))
     End Sub
 
     <Fact>
@@ -573,16 +583,23 @@ Public Class EditorTests
     <Fact>
     Public Sub PicLinkCheckRewritesOnlyFetchableSources()
         Dim Address As String = Serve(2)
+        Dim Secure As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)                 ' no https server here: its address is reached
+        Secure.Start()
+        Dim Reached = Secure.AcceptTcpClientAsync().ContinueWith(Sub(t) t.Result.Close())
+        File.Delete(Path.Combine(AppHost.Folder, "a.gif"))
         Dim Pictures As String = "<img src=""http://" & Address & "/a.gif""><img src=""file:///x.png""><img src=""C:\x.png""><img src=""/x.png""><img src="""">" &
-            "<img src=""http://" & Address & "/missing.png""><img src=""rel.png""><img src=""http://" & Address & "/b.png"">"
+            "<img src=""http://" & Address & "/missing.png""><img src=""https://127.0.0.1:" & CType(Secure.LocalEndpoint, Net.IPEndPoint).Port & "/c.png"">" &
+            "<img src=""rel.png""><img src=""http://" & Address & "/b.png"">"
         Edit()
         Dim Pasting = UiAsync(Sub()
                                   Host.Clipboard.SetText(Pictures)
                                   Key(Keys.Control Or Keys.V)
                               End Sub)
         Ui(Sub() WaitForm("frmWebAdresse").CancelButton.PerformClick())
-        Assert.StartsWith("1 Bild(er) konnte(n) nicht lokal gespeichert werden!", Answer())
+        Assert.StartsWith("2 Bild(er) konnte(n) nicht lokal gespeichert werden!", Answer())
         Finish(Pasting)
+        Assert.True(Reached.Wait(5000))
+        Secure.Stop()
         Assert.Contains(Pictures.Replace("http://" & Address & "/a.gif", "file://" & AppHost.Folder & "/a.gif"), Html)
         Assert.Equal("GIF", System.Text.Encoding.ASCII.GetString(File.ReadAllBytes(Path.Combine(AppHost.Folder, "a.gif")), 0, 3))
     End Sub

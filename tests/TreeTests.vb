@@ -430,7 +430,7 @@ Public Class TreeTests
         Assert.False(Check("Bergstein ist hart", 5, 5))
         Assert.False(Check("ein Steinbruch", 5, 5))
         Assert.True(Check("der Stein" & vbNewLine, 5, 5))                   ' at the end, trailing line break dropped
-        Assert.True(Check("Bergstein", 5, 5))                               ' at the end the sign before is not checked
+        Assert.False(Check("Bergstein", 5, 5))                              ' at the end: the sign before
     End Sub
 
     <Fact>
