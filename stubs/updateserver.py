@@ -1,5 +1,5 @@
 #!/usr/bin/env python3
-# Stand-in for the update server that VersionPruefen (frmMain.8.vb) asks for version.txt.
+# Stand-in for the update server that VersionPruefen (frmMain.Einstellungen.vb) asks for version.txt.
 # The start command points http_proxy at this loopback port; a proxy receives the absolute URL,
 # so a GET for .../version.txt is answered with the text of the version file named on the
 # command line, and every other GET (web pictures) is passed on to the host it names, without
