@@ -406,13 +406,13 @@ Partial Public Class frmMain
         Dim strg As String
         Dim RecSep As String = New String(Chr(11), 2)
 
-        Const VPT As Short = 20
-        Const RTL As Short = 36
-        Dim RTS, SIS, SNR, VP, DS As String
-        Dim IL, ILV, ILT As Short
-        Dim ICS, ANA As Integer
-        Dim ILH, posl As Integer
-        Dim FP As Boolean
+        Const PasswordLength As Short = 20
+        Const RecordStart As Short = 36
+        Dim title, parentKey, nodeKey, storedPassword, lastParentKey As String
+        Dim imageIndex, selectedImageIndex, textIndex As Short
+        Dim extent, recordEnd As Integer
+        Dim tabPos, readPos As Integer
+        Dim firstRecord As Boolean
         Dim nodes As TreeNode() = New TreeNode() {New TreeNode()}
 
         Try
@@ -447,30 +447,30 @@ Partial Public Class frmMain
                 SaveIt = True ' Zwangsmarke setzen, damit die zu ladende BookME-Datei zur Aktualisierung angeboten wird.
 
                 ' *** Kapitelnummern in den Datensätzen an das Dateiformat anpassen.
-                posl = 1
-                Dim mesg, newMesg As String
+                readPos = 1
+                Dim oldPart, newPart As String
                 Dim pos As Integer
                 Do
-                    pos = InStr(posl, strg, vbTab + "K", CompareMethod.Binary)
+                    pos = InStr(readPos, strg, vbTab + "K", CompareMethod.Binary)
                     If pos > 0 Then
-                        posl = pos + 13
-                        mesg = strg.Substring(pos - 1, 13)
-                        newMesg = mesg.Substring(0, 2) + "0" + mesg.Substring(2, 6) + "0" + mesg.Substring(8)
-                        strg = Replace(strg, mesg, newMesg)
+                        readPos = pos + 13
+                        oldPart = strg.Substring(pos - 1, 13)
+                        newPart = oldPart.Substring(0, 2) + "0" + oldPart.Substring(2, 6) + "0" + oldPart.Substring(8)
+                        strg = Replace(strg, oldPart, newPart)
                     End If
 
                 Loop Until pos = 0
 
                 ' *** 'Kapitelnr. in den HTML-Texten an das Dateiformat anpassen.
-                posl = 1
+                readPos = 1
                 Do
-                    pos = InStr(posl, strg, "href=""bookme:{{", CompareMethod.Binary)
+                    pos = InStr(readPos, strg, "href=""bookme:{{", CompareMethod.Binary)
                     If pos > 0 Then
-                        posl = pos + 21
-                        mesg = strg.Substring(pos - 1, 21)
-                        If Not (mesg.Substring(15, 5) Like "#####") Then
-                            newMesg = mesg.Substring(0, 15) + "0" + mesg.Substring(15)
-                            strg = Replace(strg, mesg, newMesg)
+                        readPos = pos + 21
+                        oldPart = strg.Substring(pos - 1, 21)
+                        If Not (oldPart.Substring(15, 5) Like "#####") Then
+                            newPart = oldPart.Substring(0, 15) + "0" + oldPart.Substring(15)
+                            strg = Replace(strg, oldPart, newPart)
                         End If
                     End If
                 Loop Until pos = 0
@@ -479,9 +479,9 @@ Partial Public Class frmMain
 
             If Mid(strg, 14, 2) = RecSep Then
 
-                VP = Mid(strg, 16, 20)
+                storedPassword = Mid(strg, 16, PasswordLength)
 
-                If Microsoft.VisualBasic.Left(VP, 1) <> Chr(11) Then
+                If Microsoft.VisualBasic.Left(storedPassword, 1) <> Chr(11) Then
                     Do
                         'Passwort abfragen und prüfen
                         VPwtOkay = False
@@ -492,17 +492,17 @@ Partial Public Class frmMain
                         If VPwtAbbruch Then InitNeueBookMEDatei() ' else Dateiname names the cancelled file and Save overwrites it
                         If VPwtAbbruch Then Return
 
-                        If VPwt = VP Then
+                        If VPwt = storedPassword Then
                             VPwtOkay = True
                         Else
                             MsgBox("Ungültiges Passwort. Bitte versuchen Sie es noch einmal!", MsgBoxStyle.OkOnly, "Hinweis")
                         End If
                     Loop Until VPwtOkay
                 End If
-                posl = VPT + 16
+                readPos = PasswordLength + 16
 
             Else
-                posl = RTL - 22
+                readPos = RecordStart - 22
             End If
             ToolStripStatusLabel1.Text = "Die BookME-Datei " + file_name + " wird geöffnet..."
             TreeView1.Nodes.Clear()
@@ -513,19 +513,19 @@ Partial Public Class frmMain
             End While
 
             Cursor.Current = Cursors.WaitCursor
-            ICS = CInt(Val(Mid(strg, 9, 5)))
-            If ICS > Me.Width Then
-                ICS = CInt(ICS / 14)
-                PanelBreite = CShort(ICS)
+            extent = CInt(Val(Mid(strg, 9, 5)))
+            If extent > Me.Width Then
+                extent = CInt(extent / 14)
+                PanelBreite = CShort(extent)
             End If
 
 
-            SplitContainer1.SplitterDistance = ICS
+            SplitContainer1.SplitterDistance = extent
 
-            FP = True
-            ICS = 0
+            firstRecord = True
+            extent = 0
 
-            DS = "K000000"
+            lastParentKey = "K000000"
             NurLesen = 0
 
             ' Baum (TreeView1) erstellen und füllen
@@ -533,59 +533,59 @@ Partial Public Class frmMain
 
             Do
                 ' Datensatzgrenzen suchen
-                If Mid(strg, posl, 5) = "UTF-8" Then
+                If Mid(strg, readPos, 5) = "UTF-8" Then
                     Exit Do
-                ElseIf Mid(strg, posl, 3) = "!=!" Then
-                    If Mid(strg, posl + 3, 2) = "RO" Then
+                ElseIf Mid(strg, readPos, 3) = "!=!" Then
+                    If Mid(strg, readPos + 3, 2) = "RO" Then
                         NurLesen = 1
                     Else
-                        ShowThisOne = Mid(strg, posl + 3, 7)
-                        posl += 12
-                        If posl < strg.Length AndAlso Mid(strg, posl, 5) = "!=!RO" Then NurLesen = 1
+                        ShowThisOne = Mid(strg, readPos + 3, 7)
+                        readPos += 12
+                        If readPos < strg.Length AndAlso Mid(strg, readPos, 5) = "!=!RO" Then NurLesen = 1
                     End If
                     Exit Do
                 Else
-                    ILH = InStr(posl, strg, vbTab, CompareMethod.Binary)
-                    SIS = Mid(strg, ILH + 1, 7)
-                    SNR = Mid(strg, ILH + 8, 7)
-                    RTS = Mid(strg, posl, ILH - posl)
-                    IL = CShort(Val(Mid(strg, ILH + 14, 1)) - 1)
-                    ILV = CShort(IL + 3)
+                    tabPos = InStr(readPos, strg, vbTab, CompareMethod.Binary)
+                    parentKey = Mid(strg, tabPos + 1, 7)
+                    nodeKey = Mid(strg, tabPos + 8, 7)
+                    title = Mid(strg, readPos, tabPos - readPos)
+                    imageIndex = CShort(Val(Mid(strg, tabPos + 14, 1)) - 1)
+                    selectedImageIndex = CShort(imageIndex + 3)
 
                     'Inhaltsverzeichnis erstellen - Verzweigung falls nötig
-                    Dim Increment As New TreeNode()
-                    Increment.Text = RTS
-                    Increment.ImageIndex = IL
-                    Increment.SelectedImageIndex = ILV
-                    Increment.Name = SNR
+                    Dim newNode As New TreeNode()
+                    newNode.Text = title
+                    newNode.ImageIndex = imageIndex
+                    newNode.SelectedImageIndex = selectedImageIndex
+                    newNode.Name = nodeKey
 
-                    ILT = CShort(Val(Mid(SNR, 2, 5)))
-                    If ILT > ICS Then
-                        ICS = ILT
-                        ReDim Preserve RText(ICS)
+                    textIndex = CShort(Val(Mid(nodeKey, 2, 5)))
+                    If textIndex > extent Then
+                        extent = textIndex
+                        ReDim Preserve RText(extent)
                     End If
 
-                    ANA = InStr(ILH + 1, strg, RecSep, CompareMethod.Binary)
-                    RText(ILT) = Mid(strg, ILH + 15, ANA - (ILH + 15))
+                    recordEnd = InStr(tabPos + 1, strg, RecSep, CompareMethod.Binary)
+                    RText(textIndex) = Mid(strg, tabPos + 15, recordEnd - (tabPos + 15))
                     ' *** Titel im Text ergänzen, wenn er in den Tags fehlt
-                    RText(ILT) = Replace(RText(ILT), "<title></title>", "<title>" + RTS + "</title>", , 1, CompareMethod.Text)
-                    RText(ILT) = Replace(RText(ILT), "<title>Kapitel</title>", "<title>" + RTS + "</title>", , 1, CompareMethod.Text)
-                    posl = ANA + 2
-                    If Not FP Then
-                        If SIS <> DS Then
-                            nodes = TreeView1.Nodes.Find(SIS, True)
-                            nodes(0).Nodes.Add(Increment)
-                            DS = SIS
+                    RText(textIndex) = Replace(RText(textIndex), "<title></title>", "<title>" + title + "</title>", , 1, CompareMethod.Text)
+                    RText(textIndex) = Replace(RText(textIndex), "<title>Kapitel</title>", "<title>" + title + "</title>", , 1, CompareMethod.Text)
+                    readPos = recordEnd + 2
+                    If Not firstRecord Then
+                        If parentKey <> lastParentKey Then
+                            nodes = TreeView1.Nodes.Find(parentKey, True)
+                            nodes(0).Nodes.Add(newNode)
+                            lastParentKey = parentKey
                         Else
-                            nodes(0).Nodes.Add(Increment)
+                            nodes(0).Nodes.Add(newNode)
                         End If
                     Else
-                        FP = False
-                        TreeView1.Nodes.Add(Increment)
-                        Label1.Text = RTS
+                        firstRecord = False
+                        TreeView1.Nodes.Add(newNode)
+                        Label1.Text = title
                     End If
                 End If
-            Loop Until posl >= strg.Length
+            Loop Until readPos >= strg.Length
 
             TreeView1.EndUpdate()
 
