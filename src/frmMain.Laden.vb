@@ -159,8 +159,8 @@ Partial Public Class frmMain
 
         If DHTMLEditInitialized Then
             If WebBrowser1.Document.DomDocument.queryCommandEnabled("FontSize") = True Then
-                Dim Index As Integer = ToolStripComboBox2.SelectedIndex + 1
-                WebBrowser1.Document.ExecCommand("FontSize", False, Index.ToString)
+                Dim FontSize As Integer = ToolStripComboBox2.SelectedIndex + 1
+                WebBrowser1.Document.ExecCommand("FontSize", False, FontSize.ToString)
                 While WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
                     Application.DoEvents()
                 End While
@@ -382,15 +382,15 @@ Partial Public Class frmMain
 
         If WebBrowser1.Document.DomDocument.queryCommandEnabled("FontSize") = True Then
             If WebBrowser1.Document.DomDocument.queryCommandValue("FontSize") IsNot Nothing Then
-                Dim Three As Short = CShort(WebBrowser1.Document.DomDocument.queryCommandValue("FontSize"))
-                If (Three >= 1 And Three <= 7) Then
-                    ToolStripComboBox2.SelectedIndex = Three - 1
+                Dim FontSize As Short = CShort(WebBrowser1.Document.DomDocument.queryCommandValue("FontSize"))
+                If (FontSize >= 1 And FontSize <= 7) Then
+                    ToolStripComboBox2.SelectedIndex = FontSize - 1
                 Else
                     ToolStripComboBox2.Enabled = False
                 End If
                 If WebBrowser1.Document.DomDocument.queryCommandIndeterm("FontSize") = True Then
                     ToolStripComboBox2.Enabled = False
-                ElseIf (Three >= 1 And Three <= 7) Then
+                ElseIf (FontSize >= 1 And FontSize <= 7) Then
                     ToolStripComboBox2.Enabled = True
                 End If
             End If
