@@ -566,13 +566,12 @@ Partial Public Class frmMain
 
             'Sourcedatei speichern ?
             If SaveIt Then
-                ' The style flags add up to 1 + 2 = 3, which is the Yes/No/Cancel button set. 6 is
-                ' Yes and saves first, 2 is Cancel and stops the open, and No falls through and
-                ' opens without saving.
-                Chk = MsgBox("Die Datei wurde geändert." + vbCr + vbCr + "Aktuelle Änderungen speichern?", MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton1)
-                If Chk = 6 Then
+                ' Yes saves first, Cancel stops the open, and No falls through and opens without
+                ' saving.
+                Chk = MsgBox("Die Datei wurde geändert." + vbCr + vbCr + "Aktuelle Änderungen speichern?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton1)
+                If Chk = MsgBoxResult.Yes Then
                     ToolStripButtonSave_Click(sender, New System.EventArgs)
-                ElseIf Chk = 2 Then
+                ElseIf Chk = MsgBoxResult.Cancel Then
                     Exit Sub
                 End If
             End If
