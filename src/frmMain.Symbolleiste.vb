@@ -557,8 +557,8 @@ Partial Public Class frmMain
         ToolStripStatusLabel1.Text = "Markierten Text nummerieren"
     End Sub
     Private Sub ToolStripButtonOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonOpen.Click
-        Dim SlashCtr As Short
-        Dim Chk As Short
+        Dim Position As Short
+        Dim Response As Short
 
         If EditorActive Then RTextUpdate()
 
@@ -568,10 +568,10 @@ Partial Public Class frmMain
             If SaveIt Then
                 ' Yes saves first, Cancel stops the open, and No falls through and opens without
                 ' saving.
-                Chk = MsgBox("Die Datei wurde geändert." + vbCr + vbCr + "Aktuelle Änderungen speichern?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton1)
-                If Chk = MsgBoxResult.Yes Then
+                Response = MsgBox("Die Datei wurde geändert." + vbCr + vbCr + "Aktuelle Änderungen speichern?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton1)
+                If Response = MsgBoxResult.Yes Then
                     ToolStripButtonSave_Click(sender, New System.EventArgs)
-                ElseIf Chk = MsgBoxResult.Cancel Then
+                ElseIf Response = MsgBoxResult.Cancel Then
                     Exit Sub
                 End If
             End If
@@ -602,13 +602,13 @@ Partial Public Class frmMain
                             If KopieAnlegen = 1 Then
                                 'Kopie anlegen
 
-                                SlashCtr = InStrRev(Replace(.FileName, "/", "\"), "\")
-                                If SlashCtr > 0 Then
+                                Position = InStrRev(Replace(.FileName, "/", "\"), "\")
+                                If Position > 0 Then
                                     ' "Kopie von " is 10 characters, so the copy's file name may
                                     ' be at most 200 characters. A 190-character name gives 200
                                     ' and is copied; a 191-character name silently gets no copy.
-                                    If Len(Mid(.FileName, SlashCtr + 1)) + 10 <= 200 Then
-                                        Dateiname = Microsoft.VisualBasic.Left(.FileName, SlashCtr) & "Kopie von " & Mid(.FileName, SlashCtr + 1)
+                                    If Len(Mid(.FileName, Position + 1)) + 10 <= 200 Then
+                                        Dateiname = Microsoft.VisualBasic.Left(.FileName, Position) & "Kopie von " & Mid(.FileName, Position + 1)
                                         ' This overwrites an existing copy of the same name.
                                         ' Dateiname is reassigned to the chosen file right after,
                                         ' so editing and saving continue on the original and the
