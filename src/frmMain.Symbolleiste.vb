@@ -121,7 +121,6 @@ Partial Public Class frmMain
         Dim NewNode As New TreeNode
 
         'Texterfassung deaktivieren
-        Dim Chk
         ' From here on, a failing step does not stop the handler, so the rename prompt still
         ' opens.
         On Error Resume Next
@@ -193,7 +192,6 @@ Partial Public Class frmMain
         Dim NewNode As New TreeNode
 
         'Texterfassung deaktivieren
-        Dim Chk
         On Error Resume Next
 
         If EditorActive Then RTextUpdate()
@@ -248,7 +246,6 @@ Partial Public Class frmMain
         'Knotenobjekt erzeugen
         Dim SelNode As New TreeNode
         Dim PrevNode As New TreeNode
-        Dim Chk
 
         On Error Resume Next
 
@@ -288,7 +285,6 @@ Partial Public Class frmMain
         'Knotenobjekt erzeugen
         Dim SelNode As New TreeNode
         Dim NextNode As New TreeNode
-        Dim Chk
         On Error Resume Next
 
         If EditorActive Then RTextUpdate()
@@ -707,7 +703,6 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ToolStripButtonSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonSave.Click
-        Dim Chk
         On Error Resume Next
 
         If EditorActive Then RTextUpdate()
