@@ -626,7 +626,7 @@ Partial Public Class frmMain
             TreeCtr = CShort(TreeCtr + 1)
             If TreeCtr > UBound(TreeMarks) Then TreeCtr = 0
             TreeMarks(TreeCtr) = TreeView1.SelectedNode.Name
-            TreeSelect = CShort(TreeCtr)
+            TreeSelect = TreeCtr
 
             strg = ""
 

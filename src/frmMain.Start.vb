@@ -167,7 +167,7 @@ Partial Public Class frmMain
             TextZeile = Split(Dokumentenvorlage, "\")
             Dokumentenvorlage = TextZeile(UBound(TextZeile))
 
-            Autor = GetSetting(My.Application.Info.AssemblyName, "Options", "Autor", Environment.UserName.ToString())
+            Autor = GetSetting(My.Application.Info.AssemblyName, "Options", "Autor", Environment.UserName)
             Minuten = GetSetting(My.Application.Info.AssemblyName, "Options", "Minuten", "0")
             Standardschrift = GetSetting(My.Application.Info.AssemblyName, "Options", "Schrift", "24")
             PgmUpdate = GetSetting(My.Application.Info.AssemblyName, "Options", "PgmUpdate", 1)
@@ -310,7 +310,7 @@ Partial Public Class frmMain
         Dim Success As Boolean
         ' The log file name is GetMD5Hash of the user name with its dashes removed, so each user
         ' appends to a separate file.
-        Dim FileName As String = Replace(GetMD5Hash(System.Environment.UserName.ToString), "-", "")
+        Dim FileName As String = Replace(GetMD5Hash(System.Environment.UserName), "-", "")
         Dim LogFile As String = ""
 
         ' *** Log-Datei **
@@ -501,7 +501,7 @@ Partial Public Class frmMain
             End If
         End If
         ' This line also runs for nodes without a name, which load no chapter.
-        Label1.Text = e.Node.FullPath.ToString
+        Label1.Text = e.Node.FullPath
     End Sub
 
     ' *****************************************************************************
