@@ -142,29 +142,29 @@ Partial Public Class frmMain
     ''' 42.
     ''' </summary>
     Public Function nextKey(newnode As TreeNode) As String
-        Dim i, LeerString As Short
+        Dim i, FreierIndex As Short
         ' Two Chr(11) characters mark a freed RText slot. The first freed slot from index 1 upward
         ' is reused before the array grows, and index 0 is never handed out.
-        LeerString = 0 : Dim leer As String = StrDup(2, Chr(11))
+        FreierIndex = 0 : Dim leer As String = StrDup(2, Chr(11))
         For i = 1 To UBound(RText)
             If RText(i) = leer Then
-                LeerString = i
+                FreierIndex = i
                 Exit For
             End If
         Next
-        If LeerString = 0 Then
+        If FreierIndex = 0 Then
             ' The array grows by one slot at most, up to index 20000. Past that, the caller gets
             ' "Stop" instead of a key, and RText stays unchanged.
             If UBound(RText) + 1 > 20000 Then
                 nextKey = "Stop"
                 Exit Function
             End If
-            LeerString = UBound(RText) + 1 : ReDim Preserve RText(LeerString)
+            FreierIndex = UBound(RText) + 1 : ReDim Preserve RText(FreierIndex)
         End If
 
         Dim neueVorlage As String
         If newnode.ImageIndex = 1 Then
-            nextKey = "K" & Format(LeerString, "00000") & "2"
+            nextKey = "K" & Format(FreierIndex, "00000") & "2"
             ' If the template file is missing, the code warns and falls back to an empty page, so
             ' a new node always gets a text.
             If Kapitelvorlage = "Keine ausgewählt" Then
@@ -180,7 +180,7 @@ Partial Public Class frmMain
                 End If
             End If
         Else
-            nextKey = "K" & Format(LeerString, "00000") & "3"
+            nextKey = "K" & Format(FreierIndex, "00000") & "3"
             ' With the epub setting on, new documents take the built-in resource and ignore any
             ' chosen document template.
             If epubVorlage = 1 Then
@@ -200,7 +200,7 @@ Partial Public Class frmMain
                 End If
             End If
         End If
-        RText(LeerString) = neueVorlage
+        RText(FreierIndex) = neueVorlage
     End Function
 
 
@@ -212,16 +212,16 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Public Sub AlleNodesDurchsuchen(ByRef n As TreeNode, ByRef u As String, ByRef nn As String)
-        ' The search stops at the first node whose five-digit index equals u. nn must be empty on
-        ' entry, or the loop quits after the first child.
-        If Mid(n.Name, 2, 5) = u Then
-            nn = n.Name
+    Public Sub AlleNodesDurchsuchen(ByRef n As TreeNode, ByRef Nummer As String, ByRef NodeName As String)
+        ' The search stops at the first node whose five-digit index equals Nummer. NodeName must
+        ' be empty on entry, or the loop quits after the first child.
+        If Mid(n.Name, 2, 5) = Nummer Then
+            NodeName = n.Name
         Else
             Dim node As TreeNode
             For Each node In n.Nodes
-                AlleNodesDurchsuchen(node, u, nn)
-                If nn.Length > 0 Then Exit For
+                AlleNodesDurchsuchen(node, Nummer, NodeName)
+                If NodeName.Length > 0 Then Exit For
             Next
         End If
     End Sub
@@ -257,10 +257,10 @@ Partial Public Class frmMain
             'InStr wurde in einer oder mehreren Zeilen  gefunden. Es findet die "UND-Suche" statt.
             Array.Clear(SuchtextUND, 0, UBound(SuchtextUND) + 1)
             Dim s, i As Short
-            Dim Steuerstring() As String = Split(Suchtext, " ", -1, CompareMethod.Text)
+            Dim Suchwörter() As String = Split(Suchtext, " ", -1, CompareMethod.Text)
             i = -1
-            For s = 0 To UBound(Steuerstring)
-                If Steuerstring(s).Length > 0 Then i += 1 : SuchtextUND(i) = Steuerstring(s)
+            For s = 0 To UBound(Suchwörter)
+                If Suchwörter(s).Length > 0 Then i += 1 : SuchtextUND(i) = Suchwörter(s)
                 If i = UBound(SuchtextUND) Then Exit For
             Next
             Call SucheText2(n)
