@@ -243,27 +243,27 @@ Partial Public Class frmMain
             If .ShowDialog() = DialogResult.OK Then 'Datei lesen
                 ' Under On Error Resume Next a read failure does not stop the method. Err.Number
                 ' is nonzero and the Else branch loads the blank page into the current slot.
-                Dim MyString As String = My.Computer.FileSystem.ReadAllText(.FileName, System.Text.Encoding.UTF8)
+                Dim Importtext As String = My.Computer.FileSystem.ReadAllText(.FileName, System.Text.Encoding.UTF8)
                 If Err.Number = 0 Then
                     'Die Datei muss <HTML> und <BODY> Anweisungen enthalten und
                     'darf keine <IFRAME>-Anweisung enthalten
-                    If Not MyString.ToLower.Contains("<html") Or Not MyString.ToLower.Contains("<body") Then
+                    If Not Importtext.ToLower.Contains("<html") Or Not Importtext.ToLower.Contains("<body") Then
                         MsgBox("Die Datei enthält keine <html> und <body>-Instruktionen" & vbCr & "und kann daher nicht importiert werden.", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, "Hinweis")
                         Exit Sub
                     Else
                         ' The text was lower-cased, so <IFRAME> in any casing is refused. The
                         ' match on "<iframe" also catches tags with attributes.
-                        If MyString.ToLower.Contains("<iframe") Then
+                        If Importtext.ToLower.Contains("<iframe") Then
                             MsgBox("Die Datei enthält die unzulässige HTML-Instruktion <iframe>" & vbCr & "und kann daher nicht importiert werden.", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, "Hinweis")
                             Exit Sub
                         End If
                     End If
                     'Den Text der Treeview-Node dem Titel zuweisen
-                    MyString = Replace(MyString, "[Titel]", TreeView1.SelectedNode.Text)
+                    Importtext = Replace(Importtext, "[Titel]", TreeView1.SelectedNode.Text)
                     'Die Macros einsetzen
-                    VariableEinsetzen(MyString)
+                    VariableEinsetzen(Importtext)
                     WebBrowser1.Document.OpenNew(False)
-                    WebBrowser1.Document.Write(MyString)
+                    WebBrowser1.Document.Write(Importtext)
                     ' Write is asynchronous. This loop pumps messages until the document reports
                     ' Complete, so DocumentText holds the written page before it is stored.
                     ' Because DoEvents runs queued messages, other menu and toolbar handlers can
