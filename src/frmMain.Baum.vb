@@ -8,8 +8,6 @@ Partial Public Class frmMain
 
     Private Sub ToolStripButtonLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonLeft.Click
         WebBrowser1.Document.ExecCommand("JustifyLeft", False, Nothing)
-        ' Messages are pumped until the browser reports Complete, so the command's effect has
-        ' settled before the handler returns.
         Do While Not WebBrowser1.ReadyState = WebBrowserReadyState.Complete
             Application.DoEvents()
         Loop
@@ -79,7 +77,6 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ToolStripButtonPic_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripButtonPic.Click
-        ' Passing True lets the browser show its own image dialog.
         WebBrowser1.Document.ExecCommand("InsertImage", True, Nothing)
         Do While Not WebBrowser1.ReadyState = WebBrowserReadyState.Complete
             Application.DoEvents()
@@ -420,7 +417,6 @@ Partial Public Class frmMain
         Try
             If Microsoft.VisualBasic.Right(TreeView1.SelectedNode.Name, 1) = "2" Then         'Kapitel löschen?
                 Dim i, s, NodeIndex As Short
-                ' GetNodeCount(True) counts all descendants, not just direct children.
                 i = TreeView1.SelectedNode.GetNodeCount(True)
                 If i > 0 Then
                     s = MsgBox("Das Kapitel und alle darin enthaltenen Dokumente werden gelöscht." & vbCr & vbCr & "Wollen Sie fortfahren?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)

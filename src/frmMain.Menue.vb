@@ -102,16 +102,12 @@ Partial Public Class frmMain
         If AnzNodes < 2 Then Exit Sub
 
         Cursor.Current = Cursors.WaitCursor
-        ' BeginUpdate stops the tree from redrawing during the repeated Remove and Insert calls.
-        ' The EndUpdate below must always be reached to resume drawing.
         TreeView1.BeginUpdate()
         ' This is a bubble sort on the node labels. Each outer pass moves the largest remaining
         ' label to the end, so the inner bound shrinks by j. With 4 nodes the inner loop runs i =
         ' 0..2, then 0..1, then 0..0.
         For j = 0 To AnzNodes - 2
             For i = 0 To AnzNodes - j - 2
-                ' String.Compare without options is case-sensitive and uses the current culture,
-                ' so the order follows that culture's rules rather than raw character codes.
                 If String.Compare(Wurzelknoten.Nodes.Item(i).Text, Wurzelknoten.Nodes.Item(i + 1).Text) > 0 Then
                     KnotenOben = Wurzelknoten.Nodes.Item(i)
                     ' ZeigerOben always equals i here. Removing the item at i twice takes out both
@@ -170,8 +166,6 @@ Partial Public Class frmMain
         If EditorActive Then RTextUpdate()
         'Delete-Key still verarbeiten
         If e.KeyCode = Keys.Delete Then
-            ' Marking Delete as an input key makes the text box handle it as ordinary input,
-            ' instead of it being processed as a command key.
             e.IsInputKey = True
         End If
     End Sub
@@ -264,10 +258,6 @@ Partial Public Class frmMain
                     VariableEinsetzen(Importtext)
                     WebBrowser1.Document.OpenNew(False)
                     WebBrowser1.Document.Write(Importtext)
-                    ' Write is asynchronous. This loop pumps messages until the document reports
-                    ' Complete, so DocumentText holds the written page before it is stored.
-                    ' Because DoEvents runs queued messages, other menu and toolbar handlers can
-                    ' run during the wait.
                     While WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
                         Application.DoEvents()
                     End While
@@ -493,7 +483,6 @@ Partial Public Class frmMain
 
     '#####################################################################################################
     Private Sub HorizontaleLinieToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HorizontaleLinieToolStripMenuItem.Click
-        ' pasteHTML replaces the current selection, if any, with the rule.
         WebBrowser1.Document.DomDocument.selection.createRange().pasteHTML("<hr noshade size=1>")
     End Sub
 
@@ -589,7 +578,6 @@ Partial Public Class frmMain
                 End While
             End If
         End If
-        ' SendWait returns only after the keystroke has been processed.
         SendKeys.SendWait("^f")
     End Sub
 

@@ -207,8 +207,6 @@ Partial Public Class frmMain
 
         ' *** Standard-Einstellungen vornehmen ***
         WebBrowser1.DocumentText = LeereSeite
-        ' DocumentText loads asynchronously, and Document.Body is only usable once ReadyState is
-        ' Complete. DoEvents lets other event handlers run while this waits.
         Do While WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
             Application.DoEvents()
         Loop
