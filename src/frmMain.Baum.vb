@@ -416,15 +416,15 @@ Partial Public Class frmMain
         If EditorActive = True Then Exit Sub                    'Kein Löschen, wenn Editor aktiv ist. Sonst geht eventuell der Text im Editor verloren.
         Try
             If Microsoft.VisualBasic.Right(TreeView1.SelectedNode.Name, 1) = "2" Then         'Kapitel löschen?
-                Dim i, s, NodeIndex As Short
-                i = TreeView1.SelectedNode.GetNodeCount(True)
-                If i > 0 Then
-                    s = MsgBox("Das Kapitel und alle darin enthaltenen Dokumente werden gelöscht." & vbCr & vbCr & "Wollen Sie fortfahren?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
+                Dim AnzUnterknoten, Antwort, NodeIndex As Short
+                AnzUnterknoten = TreeView1.SelectedNode.GetNodeCount(True)
+                If AnzUnterknoten > 0 Then
+                    Antwort = MsgBox("Das Kapitel und alle darin enthaltenen Dokumente werden gelöscht." & vbCr & vbCr & "Wollen Sie fortfahren?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
                 Else
-                    s = MsgBox("Wollen Sie das Kapitel wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
+                    Antwort = MsgBox("Wollen Sie das Kapitel wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
                 End If
-                If s = vbNo Then Exit Sub
-                If i = 0 Then           'kein Unterknoten
+                If Antwort = vbNo Then Exit Sub
+                If AnzUnterknoten = 0 Then           'kein Unterknoten
                     NodeIndex = Val(Mid(TreeView1.SelectedNode.Name, 2, 5))
                     RText(NodeIndex) = New String(Chr(11), 2)
                     TreeView1.SelectedNode.Remove()
@@ -435,9 +435,9 @@ Partial Public Class frmMain
                     TreeView1.SelectedNode.Remove()
                 End If
             Else                                                        'Es wird ein Dokument gelöscht
-                Dim s, NodeIndex As Short
-                s = MsgBox("Wollen Sie das Dokument wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
-                If s = vbNo Then Exit Sub
+                Dim Antwort, NodeIndex As Short
+                Antwort = MsgBox("Wollen Sie das Dokument wirklich löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
+                If Antwort = vbNo Then Exit Sub
                 NodeIndex = Val(Mid(TreeView1.SelectedNode.Name, 2, 5))
                 RText(NodeIndex) = New String(Chr(11), 2)
                 TreeView1.SelectedNode.Remove()

@@ -158,14 +158,14 @@ Partial Public Class frmMain
             End If
 
             Kapitelvorlage = GetSetting(My.Application.Info.AssemblyName, "Options", "Kapitelvorlage", "Dokumentenvorlage 3.htm")
-            Dim TextZeile() As String
+            Dim Pfadteile() As String
             ' Only the part after the last backslash is kept, so "C:\x\Dokumentenvorlage 3.htm"
             ' becomes "Dokumentenvorlage 3.htm". A name without a backslash stays as it is.
-            TextZeile = Split(Kapitelvorlage, "\")
-            Kapitelvorlage = TextZeile(UBound(TextZeile))
+            Pfadteile = Split(Kapitelvorlage, "\")
+            Kapitelvorlage = Pfadteile(UBound(Pfadteile))
             Dokumentenvorlage = GetSetting(My.Application.Info.AssemblyName, "Options", "Dokumentenvorlage", "Dokumentenvorlage 3.htm")
-            TextZeile = Split(Dokumentenvorlage, "\")
-            Dokumentenvorlage = TextZeile(UBound(TextZeile))
+            Pfadteile = Split(Dokumentenvorlage, "\")
+            Dokumentenvorlage = Pfadteile(UBound(Pfadteile))
 
             Autor = GetSetting(My.Application.Info.AssemblyName, "Options", "Autor", Environment.UserName)
             Minuten = GetSetting(My.Application.Info.AssemblyName, "Options", "Minuten", "0")
