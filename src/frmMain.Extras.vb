@@ -229,7 +229,7 @@ Partial Public Class frmMain
     Private Sub BerechtigungToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BerechtigungToolStripMenuItem.Click
         If EditorActive = True Then RTextUpdate()
         If NurLesen = 0 Then
-            If MsgBox("Die Berechtigung bei allen Kapiteln und Dokumenten auf 'Nur Lesen' einschränken?", 36) = MsgBoxResult.Yes Then
+            If MsgBox("Die Berechtigung bei allen Kapiteln und Dokumenten auf 'Nur Lesen' einschränken?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 NurLesen = 1
                 ToolStripButtonCut.Enabled = False
                 ToolStripButtonPaste.Enabled = False
@@ -241,7 +241,7 @@ Partial Public Class frmMain
                 SaveIt = True
             End If
         Else
-            If MsgBox("Die Einschränkung 'Nur Lesen' bei allen Kapiteln und Dokumenten aufheben?", 36) = MsgBoxResult.Yes Then
+            If MsgBox("Die Einschränkung 'Nur Lesen' bei allen Kapiteln und Dokumenten aufheben?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 NurLesen = 0
                 ToolStripButtonCut.Enabled = True
                 ToolStripButtonPaste.Enabled = True

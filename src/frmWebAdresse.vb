@@ -5,16 +5,16 @@ Option Strict On
 Friend Class frmWebAdresse
 
     ''' <summary>
-    ''' Escape (27) and Enter (13) call the same handlers as the two buttons, so both keys set
+    ''' Escape and Enter call the same handlers as the two buttons, so both keys set
     ''' WebAdresse before the form closes.
     ''' </summary>
     Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
         'KeyPress in KeyDown umwandeln wg Wirkungslosigkeit der KeyPress-Events
         '                   bei Textboxen
-        Select Case CShort(e.KeyCode)
-            Case 27
+        Select Case e.KeyCode
+            Case Keys.Escape
                 AbbrechenButton_Click(AbbrechenButton, New System.EventArgs)
-            Case 13
+            Case Keys.Enter
                 OKButton_Click(OKButton, New System.EventArgs)
         End Select
     End Sub
