@@ -61,12 +61,12 @@ Friend Class frmHyperlink
         Else
             Pos = InStr(Dateiname.Text, ":")
             If Pos > 0 Then
-                Dim psot As Integer
+                Dim SlashPos As Integer
                 ' The search for "//" starts at the colon, so a "//" that comes before it is
                 ' ignored.
-                psot = InStr(Pos, Dateiname.Text, "//")
-                If psot > 0 Then
-                    Dateiname.Text = DateiTyp & Mid(Dateiname.Text, psot + 2)
+                SlashPos = InStr(Pos, Dateiname.Text, "//")
+                If SlashPos > 0 Then
+                    Dateiname.Text = DateiTyp & Mid(Dateiname.Text, SlashPos + 2)
                 Else
                     Dateiname.Text = DateiTyp & Mid(Dateiname.Text, Pos + 1)
                 End If
@@ -121,7 +121,7 @@ Friend Class frmHyperlink
 
     Private Sub frmHyperlink_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         On Error Resume Next
-        Dim fState As Object, StPos As Integer, AnchorString As String
+        Dim SelRange As Object, StPos As Integer, AnchorString As String
         Dim Zaehler As Integer = 0
         ComboAnker.Items.Clear()
         ' The anchor list takes the URL box's place, since only one of the two is visible at a
@@ -130,18 +130,18 @@ Friend Class frmHyperlink
         Dim n As Integer = frmMain.WebBrowser1.Document.GetElementsByTagName("A").Count()
         Dim element As HtmlElement
         Dim c As HtmlElementCollection
-        Dim Substr As String
+        Dim AName As String
         If n > 0 Then
             c = frmMain.WebBrowser1.Document.GetElementsByTagName("A")
             For Each element In c
-                Substr = element.GetAttribute("name")
-                If Not Substr Is Nothing And Substr.Length <> 0 Then
+                AName = element.GetAttribute("name")
+                If Not AName Is Nothing And AName.Length <> 0 Then
                     ' Only named A elements whose name starts with "bookme_anchor" are offered.
                     ' Each one is listed by its inner text and kept as "#name" at the same index.
-                    If Substr.ToLower.StartsWith("bookme_anchor") Then
+                    If AName.ToLower.StartsWith("bookme_anchor") Then
                         ComboAnker.Items.Add(element.GetAttribute("innertext"))
                         ReDim Preserve AnkerName(Zaehler)
-                        AnkerName(Zaehler) = "#" & Substr
+                        AnkerName(Zaehler) = "#" & AName
                         Zaehler = Zaehler + 1
                     End If
                 End If
@@ -161,14 +161,14 @@ Friend Class frmHyperlink
             End If
         Else
             AnchorString = ""
-            fState = frmMain.WebBrowser1.Document.DomDocument.selection.createRange
+            SelRange = frmMain.WebBrowser1.Document.DomDocument.selection.createRange
             ' A quoted "#bookme_anchor" in the selected HTML marks an existing link to an anchor.
-            StPos = InStr(fState.HTMLText, """" & "#bookme_anchor")
+            StPos = InStr(SelRange.HTMLText, """" & "#bookme_anchor")
             If StPos > 0 Then
-                StPos = InStr(fState.HTMLText, """")
+                StPos = InStr(SelRange.HTMLText, """")
                 If StPos > 0 Then
-                    n = InStrRev(fState.HTMLText, """")
-                    If n > StPos + 1 Then AnchorString = Mid(fState.HTMLText, StPos + 1, n - StPos - 1)
+                    n = InStrRev(SelRange.HTMLText, """")
+                    If n > StPos + 1 Then AnchorString = Mid(SelRange.HTMLText, StPos + 1, n - StPos - 1)
                 End If
                 If AnchorString.Length > 0 And ComboAnker.Items.Count > 0 Then
                     ComboTyp.SelectedIndex = 0
@@ -183,11 +183,11 @@ Friend Class frmHyperlink
                     ComboTyp.SelectedIndex = 1
                 End If
             Else
-                StPos = InStr(fState.HTMLText, """")
+                StPos = InStr(SelRange.HTMLText, """")
                 If StPos > 0 Then
-                    n = InStrRev(fState.HTMLText, """")
+                    n = InStrRev(SelRange.HTMLText, """")
                     If n > StPos + 1 Then
-                        Dateiname.Text = Mid(fState.HTMLText, StPos + 1, n - StPos - 1)
+                        Dateiname.Text = Mid(SelRange.HTMLText, StPos + 1, n - StPos - 1)
                     Else
                         Dateiname.Text = ""
                     End If
@@ -280,17 +280,17 @@ Friend Class frmHyperlink
                     Dateiname.Text = ""
                 End If
         End Select
-        Dim Resultc As Boolean
+        Dim CmdEnabled As Boolean
         ' An empty Dateiname at this point means "nothing to insert", so the dialog closes without
         ' touching the document.
         If Dateiname.Text.Length > 0 Then
             Dateiname.SelectionStart = 0
             ' Unlink is enabled only when the selection already lies in a link. That link is
             ' removed first so that CreateLink replaces it rather than nesting a new one.
-            Resultc = frmMain.WebBrowser1.Document.DomDocument.queryCommandEnabled("Unlink")
-            If Resultc = False Then
-                Resultc = frmMain.WebBrowser1.Document.DomDocument.queryCommandEnabled("CreateLink")
-                If Resultc = True Then
+            CmdEnabled = frmMain.WebBrowser1.Document.DomDocument.queryCommandEnabled("Unlink")
+            If CmdEnabled = False Then
+                CmdEnabled = frmMain.WebBrowser1.Document.DomDocument.queryCommandEnabled("CreateLink")
+                If CmdEnabled = True Then
                     frmMain.WebBrowser1.Document.ExecCommand("CreateLink", False, Dateiname.Text)
                     ' This waits for the browser to finish applying the command before the dialog
                     ' closes.
@@ -299,15 +299,15 @@ Friend Class frmHyperlink
                     End While
                 End If
             Else
-                Resultc = frmMain.WebBrowser1.Document.DomDocument.queryCommandEnabled("Unlink")
-                If Resultc = True Then
+                CmdEnabled = frmMain.WebBrowser1.Document.DomDocument.queryCommandEnabled("Unlink")
+                If CmdEnabled = True Then
                     frmMain.WebBrowser1.Document.ExecCommand("Unlink", False, Nothing)
                     While frmMain.WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
                         Application.DoEvents()
                     End While
                 End If
-                Resultc = frmMain.WebBrowser1.Document.DomDocument.queryCommandEnabled("CreateLink")
-                If Resultc = True Then
+                CmdEnabled = frmMain.WebBrowser1.Document.DomDocument.queryCommandEnabled("CreateLink")
+                If CmdEnabled = True Then
                     frmMain.WebBrowser1.Document.ExecCommand("CreateLink", False, Dateiname.Text)
                     While frmMain.WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
                         Application.DoEvents()
