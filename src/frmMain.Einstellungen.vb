@@ -4,8 +4,8 @@ Partial Public Class frmMain
     Private Sub ListView1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListView1.Click
         Dim SingleItemName As String
         Dim Treenodes As TreeNode()
-        Dim SearchSucess As Boolean
-        Dim AllLists As Object
+        Dim SearchSuccess As Boolean
+        Dim SelRange As Object
         'Module variable to control save events
         If EditorActive Then
             RTextUpdate()
@@ -26,7 +26,7 @@ Partial Public Class frmMain
             If Treenodes IsNot Nothing AndAlso Treenodes.Length > 0 Then
                 'set the searched node as SelectedNode and force WebBr1 to search for filename
                 TreeView1.SelectedNode = Treenodes(0)
-                SearchSucess = False
+                SearchSuccess = False
                 ' Only the first selected item whose text is found gets highlighted and scrolled
                 ' to; the Exit Sub below ends the loop at that point.
                 ' DoEvents lets the browser finish loading while this handler is still running.
@@ -35,21 +35,21 @@ Partial Public Class frmMain
                     Application.DoEvents()
                 End While
                 ' The range is taken from the loaded page, not from the one it replaces.
-                AllLists = WebBrowser1.Document.DomDocument.body.createtextrange
+                SelRange = WebBrowser1.Document.DomDocument.body.createtextrange
                 ' These are findText flags with a count of 1: 2 alone matches whole words, 4 alone
                 ' matches case, and 6 is 2 + 4 for both.
                 If AuswahlGS1 And AuswahlGS2 Then
-                    SearchSucess = AllLists.findText(Suchtext, 1, 6)
+                    SearchSuccess = SelRange.findText(Suchtext, 1, 6)
                 ElseIf AuswahlGS1 Then
-                    SearchSucess = AllLists.findText(Suchtext, 1, 2)
+                    SearchSuccess = SelRange.findText(Suchtext, 1, 2)
                 ElseIf AuswahlGS2 Then
-                    SearchSucess = AllLists.findText(Suchtext, 1, 4)
+                    SearchSuccess = SelRange.findText(Suchtext, 1, 4)
                 Else
-                    SearchSucess = AllLists.findText(Suchtext)
+                    SearchSuccess = SelRange.findText(Suchtext)
                 End If
-                If SearchSucess = True Then
-                    AllLists.Select(True)
-                    AllLists.scrollIntoView(True)
+                If SearchSuccess = True Then
+                    SelRange.Select(True)
+                    SelRange.scrollIntoView(True)
                     Sleep(50) 'When deleting node, System hangs with status moduleredirection. At about 24% . Workaround
                     Exit Sub
                 End If
