@@ -132,11 +132,9 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ToolStripButtonBackground_Click(sender As Object, e As EventArgs) Handles ToolStripButtonBackground.Click
-        Dim Result As DialogResult
         ColorDialog1.AllowFullOpen = True
-        Result = ColorDialog1.ShowDialog
         ' Cancel leaves the page colour unchanged.
-        If Result = Windows.Forms.DialogResult.OK Then WebBrowser1.Document.BackColor = ColorDialog1.Color
+        If ColorDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then WebBrowser1.Document.BackColor = ColorDialog1.Color
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick

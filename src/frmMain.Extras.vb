@@ -219,11 +219,9 @@ Partial Public Class frmMain
     End Sub
 
     Private Function GetMD5Hash(sText As String) As String
-        Dim sHash As String
         Dim oMD5 As New MD5CryptoServiceProvider
         oMD5.ComputeHash(Encoding.UTF8.GetBytes(sText))
-        sHash = BitConverter.ToString(oMD5.Hash)
-        Return sHash
+        Return BitConverter.ToString(oMD5.Hash)
     End Function
 
     Private Sub BerechtigungToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BerechtigungToolStripMenuItem.Click
