@@ -9,8 +9,6 @@ Imports Microsoft.VisualBasic.FileIO
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    'Wird vom Windows Form-Designer benötigt.
-
     ' Ermittelt und übernimmt die Einstellungen der Symbolleisten
     Private Sub TimerToolbar_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles TimerToolbar.Tick
         On Error Resume Next

@@ -215,8 +215,6 @@ Friend Class frmOptionen
 
                 strContent = Replace(strContent, "[Standardschrift]", strSchrift)
                 strContent = Replace(strContent, "[PfadVorlagen]", ZwPfadVorlagen)
-                ' MMM gives the abbreviated month name of the current culture. "%d" gives the day
-                ' without a leading zero; the % makes the single letter a custom format.
                 strContent = Replace(strContent, "[Jahr]", Format(Now, "yyyy"))
                 strContent = Replace(strContent, "[Monat]", Format(Now, "MMM"))
                 strContent = Replace(strContent, "[Tag]", Format(Now, "%d"))
@@ -683,7 +681,6 @@ Friend Class frmOptionen
     End Sub
 	
 	Private Sub Text1_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
-		' Option Strict Off allows the narrowing from Keys to Short; Escape is 27.
 		Dim KeyCode As Short = eventArgs.KeyCode
 		
 		Select Case KeyCode

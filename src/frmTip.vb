@@ -48,7 +48,6 @@ Partial Friend Class frmTip
 
     Private Sub frmTip_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         chkLoadTipsAtStartup.CheckState = ShowAtStartup
-        ' Seeds Rnd from the clock so the tip sequence differs between runs.
         Call Randomize()
         Dim sFile As String = My.Application.Info.DirectoryPath & "\" & TIP_FILE
         If Not LoadTips(sFile) Then
