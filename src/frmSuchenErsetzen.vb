@@ -29,10 +29,10 @@ Partial Friend Class frmSuchenErsetzen
 				'Groß-/Kleinschreibung beachten, ganzes Wort suchen
 				Found = range.findText(Suchtext, 1, 6)
 			ElseIf AuswahlSE1 Then 
-				'Groß-/Kleinschreibung beachten
+				'ganzes Wort suchen
 				Found = range.findText(Suchtext, 1, 2)
 			ElseIf AuswahlSE2 Then 
-				'ganzes Wort suchen
+				'Groß-/Kleinschreibung beachten
 				Found = range.findText(Suchtext, 1, 4)
 			Else
 				Found = range.FindText(Suchtext)
@@ -123,10 +123,10 @@ Partial Friend Class frmSuchenErsetzen
 			'Groß-/Kleinschreibung beachten, ganzes Wort suchen
             Found = range.findText(Suchtext, 1, 6)
 		ElseIf AuswahlSE1 Then 
-			'Groß-/Kleinschreibung beachten
+			'ganzes Wort suchen
             Found = range.findText(Suchtext, 1, 2)
         ElseIf AuswahlSE2 Then
-            'ganzes Wort suchen
+            'Groß-/Kleinschreibung beachten
             Found = range.findText(Suchtext, 1, 4)
         Else
             Found = range.findText(Suchtext)
