@@ -122,13 +122,13 @@ Errhandler:
         While WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
             Application.DoEvents()
         End While
-        Dim lBrng As Object = WebBrowser1.Document.DomDocument.body.createtextrange
-        If lBrng.findText("Hier Text eingeben...") = True Then
-            lBrng.Select(True)
-            lBrng.scrollIntoView(True)
+        Dim SelRange As Object = WebBrowser1.Document.DomDocument.body.createtextrange
+        If SelRange.findText("Hier Text eingeben...") = True Then
+            SelRange.Select(True)
+            SelRange.scrollIntoView(True)
             Sleep(50)
         Else
-            lBrng.collapse(False)
+            SelRange.collapse(False)
             While WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
                 Application.DoEvents()
             End While
@@ -325,8 +325,8 @@ Errhandler:
 
                 If WebBrowser1.Document.DomDocument.selection.type = "Text" Then
 
-                    Dim cntrl = WebBrowser1.Document.DomDocument.selection.createRange
-                    If InStr(cntrl.HTMLText, "bookme:{{") = 0 Then
+                    Dim range = WebBrowser1.Document.DomDocument.selection.createRange
+                    If InStr(range.HTMLText, "bookme:{{") = 0 Then
                         Hyperlink2ToolStripMenuItem1.Enabled = True
                     Else
                         Hyperlink2ToolStripMenuItem1.Enabled = False
