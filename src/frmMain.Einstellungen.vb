@@ -205,7 +205,7 @@ Partial Public Class frmMain
                             If NewLine(i).Length > 8 Then
                                 Autor = NewLine(i).Substring(8)
                             Else
-                                Autor = Environment.UserName.ToString
+                                Autor = Environment.UserName
                             End If
                         Case "[Minuten"
                             Minuten = NewLine(i).Substring(10)
