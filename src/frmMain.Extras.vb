@@ -9,8 +9,6 @@ Imports Microsoft.VisualBasic.FileIO
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    'Wird vom Windows Form-Designer benötigt.
-
     ' Ermittelt und übernimmt die Einstellungen der Symbolleisten
     Private Sub TimerToolbar_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles TimerToolbar.Tick
         On Error Resume Next
@@ -219,17 +217,15 @@ Partial Public Class frmMain
     End Sub
 
     Private Function GetMD5Hash(sText As String) As String
-        Dim sHash As String
         Dim oMD5 As New MD5CryptoServiceProvider
         oMD5.ComputeHash(Encoding.UTF8.GetBytes(sText))
-        sHash = BitConverter.ToString(oMD5.Hash)
-        Return sHash
+        Return BitConverter.ToString(oMD5.Hash)
     End Function
 
     Private Sub BerechtigungToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BerechtigungToolStripMenuItem.Click
         If EditorActive = True Then RTextUpdate()
         If NurLesen = 0 Then
-            If MsgBox("Die Berechtigung bei allen Kapiteln und Dokumenten auf 'Nur Lesen' einschränken?", 36) = MsgBoxResult.Yes Then
+            If MsgBox("Die Berechtigung bei allen Kapiteln und Dokumenten auf 'Nur Lesen' einschränken?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 NurLesen = 1
                 ToolStripButtonCut.Enabled = False
                 ToolStripButtonPaste.Enabled = False
@@ -241,7 +237,7 @@ Partial Public Class frmMain
                 SaveIt = True
             End If
         Else
-            If MsgBox("Die Einschränkung 'Nur Lesen' bei allen Kapiteln und Dokumenten aufheben?", 36) = MsgBoxResult.Yes Then
+            If MsgBox("Die Einschränkung 'Nur Lesen' bei allen Kapiteln und Dokumenten aufheben?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 NurLesen = 0
                 ToolStripButtonCut.Enabled = True
                 ToolStripButtonPaste.Enabled = True
