@@ -77,7 +77,7 @@ Partial Class frmExportieren
             ' For example, chapter 1 gives "bme00001.htm", the default topic.
             Pointer = "bme" & Format(Nummer, "00000") & ".htm"
             Dim temp As String
-            temp = PathChange2(RText(Nummer), Projektverzeichnis)
+            temp = CopyPicturesForPageInFolder(RText(Nummer), Projektverzeichnis)
             temp = InternalLinkChm(temp)
             temp = Replace(temp, "\", "/")
 
@@ -336,7 +336,7 @@ Partial Class frmExportieren
                         " </OBJECT>" & vbCrLf
                     End If
 
-                    Dim Inhalt As String = PathChange2(RText(Val(Mid(Enum1.Name, 2, 5))), Pfad)
+                    Dim Inhalt As String = CopyPicturesForPageInFolder(RText(Val(Mid(Enum1.Name, 2, 5))), Pfad)
                     Inhalt = InternalLink(Inhalt)
                     Inhalt = Replace(Inhalt, "\", "/")
                     My.Computer.FileSystem.WriteAllText(Pfad & temp, International(Inhalt), False, System.Text.Encoding.UTF8)
@@ -487,8 +487,8 @@ Partial Class frmExportieren
             'Hauptverzeichnis
 
             chapt = Val(Mid(tempKnoten.Name, 2, 5))
-            temp = PathChange2(RText(chapt), Projektverzeichnis)
-            temp = PathChange4(temp, Projektverzeichnis)
+            temp = CopyPicturesForPageInFolder(RText(chapt), Projektverzeichnis)
+            temp = CopyLinkedFilesForPageInFolder(temp, Projektverzeichnis)
             temp = InternalLink(temp)
             temp = Replace(temp, "\", "/")
             My.Computer.FileSystem.WriteAllText(Projektverzeichnis & "bme00001.htm", temp, False, System.Text.Encoding.UTF8)

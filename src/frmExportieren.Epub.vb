@@ -182,7 +182,7 @@ Partial Class frmExportieren
                                         "<h4>Epub Edition</h4>" & vbNewLine
                                     selected &= "<h5>Erstellt mit &copy; BookME</h5>" & vbNewLine
                                     selected &= "</body>" & vbNewLine & "</html>" & vbNewLine
-                                    selected = PathChange2(selected, Pfad)
+                                    selected = CopyPicturesForPageInFolder(selected, Pfad)
                                     ' Hrefs inside the XHTML use forward slashes.
                                     selected = Replace(selected, "\", "/")
                                     My.Computer.FileSystem.WriteAllText(Pfad & "title.htm", selected, False, Encoding.UTF8)
@@ -289,7 +289,7 @@ Partial Class frmExportieren
     ''' Pfad\images and rewrites the references. Paths that do not exist are counted once each in
     ''' MissingPics and listed in errorstream.
     ''' </summary>
-    Private Function PathChange(ByVal temp As String, ByVal Pfad As String)
+    Private Function CopyPicturesForPageBesideFolder(ByVal temp As String, ByVal Pfad As String)
         Dim hits, idx As Integer
         Dim str, image, img As String
 
@@ -506,6 +506,6 @@ Partial Class frmExportieren
             hits = InStr(hits + 5, LCase(temp), "<img ")
         Loop
 
-        PathChange = temp
+        CopyPicturesForPageBesideFolder = temp
     End Function
 End Class

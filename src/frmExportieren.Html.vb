@@ -242,7 +242,7 @@ Partial Friend Class frmExportieren
 
             Lfnr = (Val(Mid$(Node.Name, 2, 5))) 'Lfnr speichern
 
-            TextHtm = PathChange2(RText(Lfnr), Pfad)
+            TextHtm = CopyPicturesForPageInFolder(RText(Lfnr), Pfad)
             TextHtm = InternalLink(TextHtm)                                             'Alle internen Verlinkungen auf ".htm" ändern
             ' The slash replacement runs after the path and link rewrites, so paths produced by
             ' them are converted too.
@@ -306,7 +306,7 @@ Partial Friend Class frmExportieren
 
                     ' Pfad bei allen Pfadangaben ändern
                     Dim TextHtm As String
-                    TextHtm = PathChange2(RText(Val(Mid$(node.Name, 2, 5))), Pfad)
+                    TextHtm = CopyPicturesForPageInFolder(RText(Val(Mid$(node.Name, 2, 5))), Pfad)
                     TextHtm = InternalLink(TextHtm)                                                 'Alle internen Verlinkungen auf ".htm" ändern
                     TextHtm = Replace(TextHtm, "\", "/", Compare:=CompareMethod.Binary)             'Alle internen Verlinkungen von "\" auf "/" ändern
                     My.Computer.FileSystem.WriteAllText(Pfad & datei, TextHtm, False, System.Text.Encoding.UTF8)
@@ -327,7 +327,7 @@ Partial Friend Class frmExportieren
     End Sub
     ''' <summary>
     ''' Same ids, files and table-of-contents lines as EnumChildrenHtml, but each page also passes
-    ''' through PathChange4.
+    ''' through CopyLinkedFilesForPageInFolder.
     ''' </summary>
     Private Sub EnumChildrenHtmlZip(ByRef n As TreeNode, ByRef daten As String, ByRef lnr As Integer, ByRef NeueLfr() As Short, ByVal Pfad As String)
         Dim node As TreeNode
@@ -358,8 +358,8 @@ Partial Friend Class frmExportieren
 
                     ' Pfad bei allen Pfadangaben ändern
                     Dim TextHtm As String
-                    TextHtm = PathChange2(RText(Val(Mid$(node.Name, 2, 5))), Pfad)
-                    TextHtm = PathChange4(TextHtm, Pfad)
+                    TextHtm = CopyPicturesForPageInFolder(RText(Val(Mid$(node.Name, 2, 5))), Pfad)
+                    TextHtm = CopyLinkedFilesForPageInFolder(TextHtm, Pfad)
                     TextHtm = InternalLink(TextHtm)                             'Alle internen Verlinkungen auf ".htm" ändern
                     TextHtm = Replace(TextHtm, "\", "/", Compare:=CompareMethod.Binary)         'Alle internen Verlinkungen von "\" auf "/" ändern
                     My.Computer.FileSystem.WriteAllText(Pfad & datei, TextHtm, False, System.Text.Encoding.UTF8)

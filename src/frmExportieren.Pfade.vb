@@ -9,7 +9,7 @@ Partial Class frmExportieren
     ''' Missing ones go to MissingPics and errorstream. On Error Resume Next lets the run go on
     ''' after a failed copy.
     ''' </summary>
-    Private Function PathChange2(ByVal temp As String, ByVal Pfad As String)
+    Private Function CopyPicturesForPageInFolder(ByVal temp As String, ByVal Pfad As String)
         ' ersetzt relative Pfade für Bilddateien
         On Error Resume Next
 
@@ -204,7 +204,7 @@ Partial Class frmExportieren
 
     End Function
 
-    Private Function PathChange3(ByVal temp As String, ByVal Pfad As String)
+    Private Function CopyLinkedFilesForPageBesideFolder(ByVal temp As String, ByVal Pfad As String)
         ' ersetzt absolute Pfade für Dateilinks
         On Error Resume Next
 
@@ -259,7 +259,7 @@ Partial Class frmExportieren
         Return temp
     End Function
 
-    Private Function PathChange4(ByVal temp As String, ByVal Pfad As String)
+    Private Function CopyLinkedFilesForPageInFolder(ByVal temp As String, ByVal Pfad As String)
         ' alternative für CHM
         On Error Resume Next
         Dim tpos, tpos1, tpos2 As Integer
@@ -474,7 +474,7 @@ Partial Class frmExportieren
             Loop
 
             ' Runs after the tag lowering; copies pictures and adds to PicNames and MissingPics.
-            EpubText = PathChange2(EpubText, Pfad)
+            EpubText = CopyPicturesForPageInFolder(EpubText, Pfad)
             EpubText = Replace(EpubText, "\", "/")
 
             ' For e-book chapters, file links are removed rather than copied.

@@ -79,7 +79,7 @@ Partial Friend Class frmExportieren
                                 Directory.CreateDirectory(path)
                                 System.IO.Directory.CreateDirectory(path & "\images")
                                 path = path & "\"
-                                datastream = PathChange(Module1.RText(Module1.RTextPtr), path)
+                                datastream = CopyPicturesForPageBesideFolder(Module1.RText(Module1.RTextPtr), path)
                                 ' This turns every backslash in the page into a forward slash,
                                 ' not only those inside paths.
                                 datastream = Replace(datastream, "\", "/")
@@ -140,7 +140,7 @@ Partial Friend Class frmExportieren
                                 ' name, for example "K000011" gives 1 and "bme00001.htm".
                                 bmeNum = Val(Microsoft.VisualBasic.Mid(frmMain.TreeView1.SelectedNode.Name, 2, 5))
                                 indexName = "bme" & Format(bmeNum, "00000") & ".htm"
-                                datastream = PathChange2(Module1.RText(bmeNum), path)
+                                datastream = CopyPicturesForPageInFolder(Module1.RText(bmeNum), path)
                                 ' The page itself is written as UTF-8, while the project and
                                 ' contents files below use the system ANSI code page.
                                 datastream = International(datastream)
@@ -337,10 +337,10 @@ Partial Friend Class frmExportieren
                                 End If
 
                                 path = path & "\"
-                                datastream = PathChange(Module1.RText(Module1.RTextPtr), path)
+                                datastream = CopyPicturesForPageBesideFolder(Module1.RText(Module1.RTextPtr), path)
                                 ' This is a second pass over the page, with the "files" folder
                                 ' created above.
-                                datastream = PathChange3(datastream, path)
+                                datastream = CopyLinkedFilesForPageBesideFolder(datastream, path)
 
                                 datastream = Replace(datastream, "\", "/")
 

@@ -267,12 +267,12 @@ Public Class ExportTests
     Public Sub PathChangeCopiesPicturesAndListsMissingOnce()
         Dim Missing As String = "<img src=""file://" & Pics & "/fehlt.png"">"
         Dim Page As String = Pic("bild.png") & Missing & Missing & "<img src=""rel/x.png""><td background=""file://" & Pics & "/bild.png"">"
-        For Each Rule In {"PathChange", "PathChange2"}
+        For Each Rule In {"CopyPicturesForPageBesideFolder", "CopyPicturesForPageInFolder"}
             Dim Target As String = Out(Rule)
             Directory.CreateDirectory(Path.Combine(Target, "images"))
             Dim Wizard = Ui(Function() New frmExportieren())
             Dim Html As String = Run(Wizard, Rule, Page, Target & "\")
-            Dim Local As String = If(Rule = "PathChange", Rule & "\images\bild.png", "images\bild.png")
+            Dim Local As String = If(Rule = "CopyPicturesForPageBesideFolder", Rule & "\images\bild.png", "images\bild.png")
             Assert.Equal(2, Split(Html, "src=""" & Local & """").Length)
             Assert.Contains("background=""" & Local & """", Html)
             Assert.Contains("src=""rel/x.png""", Html)
