@@ -305,50 +305,50 @@ Partial Class frmExportieren
                           ByVal Verzeichnis As String, ByVal Pfad As String)
 
         ' Fehler dedektieren
-        Dim temp As String = "bme?????.htm"
+        Dim datei As String = "bme?????.htm"
         Try
 
-            Dim Enum1 As TreeNode
+            Dim Knoten As TreeNode
 
             lLevel += 1
             If n.GetNodeCount(False) = 0 Then
             Else
 
-                Enum1 = n.FirstNode
+                Knoten = n.FirstNode
 
                 Do
-                    temp = "bme" & Format(Val(Mid(Enum1.Name, 2, 5)), "00000") & ".htm"
-                    daten = daten & temp & vbCrLf
+                    datei = "bme" & Format(Val(Mid(Knoten.Name, 2, 5)), "00000") & ".htm"
+                    daten = daten & datei & vbCrLf
 
                     ' Only entries with children open a nested list and get the folder image.
                     ' Leaves are plain entries.
-                    If Enum1.GetNodeCount(False) <> 0 Then
+                    If Knoten.GetNodeCount(False) <> 0 Then
                         tocdaten = tocdaten & " <LI> <OBJECT type=" & Chr(34) & "text/sitemap" & Chr(34) & ">" & vbCrLf & _
-                        " <param name=" & Chr(34) & "Name" & Chr(34) & " value=" & Chr(34) & maskChar(Enum1.Text) & Chr(34) & ">" & vbCrLf & _
-                        " <param name=" & Chr(34) & "Local" & Chr(34) & " value=" & Chr(34) & temp & Chr(34) & ">" & vbCrLf & _
+                        " <param name=" & Chr(34) & "Name" & Chr(34) & " value=" & Chr(34) & maskChar(Knoten.Text) & Chr(34) & ">" & vbCrLf & _
+                        " <param name=" & Chr(34) & "Local" & Chr(34) & " value=" & Chr(34) & datei & Chr(34) & ">" & vbCrLf & _
                         " <param name=" & Chr(34) & "ImageNumber" & Chr(34) & " value=" & Chr(34) & "1" & Chr(34) & ">" & vbCrLf & _
                         " </OBJECT>" & vbCrLf & _
                         " <UL>" & vbCrLf
                     Else
                         tocdaten = tocdaten & " <LI> <OBJECT type=" & Chr(34) & "text/sitemap" & Chr(34) & ">" & vbCrLf & _
-                        " <param name=" & Chr(34) & "Name" & Chr(34) & " value=" & Chr(34) & maskChar(Enum1.Text) & Chr(34) & ">" & vbCrLf & _
-                        " <param name=" & Chr(34) & "Local" & Chr(34) & " value=" & Chr(34) & temp & Chr(34) & ">" & vbCrLf & _
+                        " <param name=" & Chr(34) & "Name" & Chr(34) & " value=" & Chr(34) & maskChar(Knoten.Text) & Chr(34) & ">" & vbCrLf & _
+                        " <param name=" & Chr(34) & "Local" & Chr(34) & " value=" & Chr(34) & datei & Chr(34) & ">" & vbCrLf & _
                         " </OBJECT>" & vbCrLf
                     End If
 
-                    Dim Inhalt As String = CopyPicturesForPageInFolder(RText(Val(Mid(Enum1.Name, 2, 5))), Pfad)
+                    Dim Inhalt As String = CopyPicturesForPageInFolder(RText(Val(Mid(Knoten.Name, 2, 5))), Pfad)
                     Inhalt = InternalLink(Inhalt)
                     Inhalt = Replace(Inhalt, "\", "/")
-                    My.Computer.FileSystem.WriteAllText(Pfad & temp, International(Inhalt), False, System.Text.Encoding.UTF8)
+                    My.Computer.FileSystem.WriteAllText(Pfad & datei, International(Inhalt), False, System.Text.Encoding.UTF8)
 
-                    EnumChildrenChm(Enum1, daten, tocdaten, lLevel, Verzeichnis, Pfad)
+                    EnumChildrenChm(Knoten, daten, tocdaten, lLevel, Verzeichnis, Pfad)
                     ' This closes the <UL> opened for n: by its own entry in the parent's loop, or
                     ' by the opening list of the TOC for the start node.
-                    If Enum1 Is n.LastNode Then
+                    If Knoten Is n.LastNode Then
                         tocdaten = tocdaten & "</UL>" & vbCrLf
                         Exit Do
                     End If
-                    Enum1 = Enum1.NextNode
+                    Knoten = Knoten.NextNode
 
                 Loop
 
@@ -357,7 +357,7 @@ Partial Class frmExportieren
 
         Catch ex As Exception
             Cursor.Current = Cursors.Default
-            MsgBox("Beim Exportieren von '" & temp & "' ist ein Fehler aufgetreten!" & vbCr & vbCr & "Fehler: " & Err.Description, _
+            MsgBox("Beim Exportieren von '" & datei & "' ist ein Fehler aufgetreten!" & vbCr & vbCr & "Fehler: " & Err.Description, _
                    MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Hinweis")
         End Try
 
