@@ -43,13 +43,13 @@ Partial Class frmExportieren
             If Dir(Projektverzeichnis & "\images", vbDirectory) = "" Then MkDir(Projektverzeichnis & "\images")
 
             pos = InStrRev(Replace(Projektverzeichnis, "/", "\"), "\")
-            Dim Bild As String
+            Dim Ordnername As String
 
             If pos = 0 Then
-                Bild = Projektverzeichnis & "\"
+                Ordnername = Projektverzeichnis & "\"
             Else
-                ' Bild is the last folder name plus a backslash, e.g. "Hilfe\".
-                Bild = Strings.Right(Projektverzeichnis, Len(Projektverzeichnis) - pos) & "\"
+                ' Ordnername is the last folder name plus a backslash, e.g. "Hilfe\".
+                Ordnername = Strings.Right(Projektverzeichnis, Len(Projektverzeichnis) - pos) & "\"
             End If
 
 
@@ -122,7 +122,7 @@ Partial Class frmExportieren
 
 
             'HHC
-            If tempKnoten.GetNodeCount(False) > 0 Then EnumChildrenChm(tempKnoten, datastream, TOCstream, 0, Bild, Projektverzeichnis)
+            If tempKnoten.GetNodeCount(False) > 0 Then EnumChildrenChm(tempKnoten, datastream, TOCstream, 0, Ordnername, Projektverzeichnis)
 
             datastream = datastream & PicNames & vbCrLf & "[INFOTYPES]" & vbCrLf & vbCrLf
 
