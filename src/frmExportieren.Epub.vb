@@ -13,7 +13,7 @@ Partial Class frmExportieren
         Dim p1, p2 As Int16
         Dim playorder As Int16 = 0
         Dim Knoten, MainKnoten As TreeNode
-        Dim wrd As Object
+        Dim textRange As Object
         Dim selected As String
         Dim Kopf As String = "<spine toc=""ncx"">" & vbNewLine & "<itemref idref=""title""/>" & vbNewLine
         Dim contentbody As String
@@ -96,12 +96,12 @@ Partial Class frmExportieren
                         Loop
                         ' Late-bound call on the browser's document. The label searches below
                         ' expect the range's lines to end in vbNewLine.
-                        wrd = WebBrowser1.Document.DomDocument.body.createtextrange()
-                        wrd.Select()
+                        textRange = WebBrowser1.Document.DomDocument.body.createtextrange()
+                        textRange.Select()
                         Do Until WebBrowser1.ReadyState = WebBrowserReadyState.Complete
                             Application.DoEvents()
                         Loop
-                        selected = wrd.Text
+                        selected = textRange.Text
                         p1 = InStr(selected, "Copyright:", CompareMethod.Text)
                         ' A missing label leaves the placeholder in content.opf untouched; a label
                         ' without a following line break empties it.

@@ -129,7 +129,7 @@ Partial Friend Class frmExportieren
         On Error Resume Next
         Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
         Dim Suchtext As String
-        Dim patext As Object
+        Dim TextRange As Object
         Dim Node As TreeNode
 
         datastream = ""
@@ -149,14 +149,14 @@ Partial Friend Class frmExportieren
             System.Windows.Forms.Application.DoEvents()
         End While
         ' Complete Document-structure.
-        patext = WebBrowser1.Document.DomDocument.body.createtextrange
-        patext.Select()
+        TextRange = WebBrowser1.Document.DomDocument.body.createtextrange
+        TextRange.Select()
         ' Show Formatted Text.
         While WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
             System.Windows.Forms.Application.DoEvents()
         End While
         ' Complete Document-structure.
-        Suchtext = Node.Text & vbCrLf & vbCrLf & patext.Text
+        Suchtext = Node.Text & vbCrLf & vbCrLf & TextRange.Text
         EnumChildrenText(Node, Suchtext)
         datastream = Suchtext
         DatastreamSpeichern(PfadundDatei.Text)

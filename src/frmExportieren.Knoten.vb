@@ -10,7 +10,7 @@ Partial Class frmExportieren
 
 
       Do
-        Dim i As Object
+        Dim textRange As Object
         ' The page key is the up to five characters after the first character of the node name, so
         ' a name like "n00042" gives 42.
         WebBrowser1.DocumentText = RText(Val(Mid(currentNode.Name, 2, 5)))
@@ -20,12 +20,12 @@ Partial Class frmExportieren
           Application.DoEvents()
         Loop
 
-        i = WebBrowser1.Document.DomDocument.body.createtextrange()
-        i.Select()
+        textRange = WebBrowser1.Document.DomDocument.body.createtextrange()
+        textRange.Select()
         Do While WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
           Application.DoEvents()
         Loop
-        aNodes = aNodes & vbCrLf & vbCrLf & vbCrLf & currentNode.Text & vbCrLf & vbCrLf & i.Text
+        aNodes = aNodes & vbCrLf & vbCrLf & vbCrLf & currentNode.Text & vbCrLf & vbCrLf & textRange.Text
 
         EnumChildrenText(currentNode, aNodes)
         ' Children are visited in order, each followed by its own descendants.
