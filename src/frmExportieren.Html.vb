@@ -128,7 +128,7 @@ Partial Friend Class frmExportieren
         ' save call.
         On Error Resume Next
         Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
-        Dim Suchtext As String
+        Dim Gesamttext As String
         Dim TextRange As Object
         Dim Node As TreeNode
 
@@ -156,9 +156,9 @@ Partial Friend Class frmExportieren
             System.Windows.Forms.Application.DoEvents()
         End While
         ' Complete Document-structure.
-        Suchtext = Node.Text & vbCrLf & vbCrLf & TextRange.Text
-        EnumChildrenText(Node, Suchtext)
-        datastream = Suchtext
+        Gesamttext = Node.Text & vbCrLf & vbCrLf & TextRange.Text
+        EnumChildrenText(Node, Gesamttext)
+        datastream = Gesamttext
         DatastreamSpeichern(PfadundDatei.Text)
         datastream = ""
 
