@@ -63,15 +63,15 @@ Partial Friend Class frmExportieren
                                 If Microsoft.VisualBasic.Right(PfadundDatei.Text, 4) <> ".htm" Then
                                     PfadundDatei.Text = PfadundDatei.Text & ".htm"
                                 End If
-                                Dim i2 As Int16
+                                Dim dotPos As Int16
                                 Dim path As String
-                                i2 = InStrRev(PfadundDatei.Text, ".")
+                                dotPos = InStrRev(PfadundDatei.Text, ".")
                                 ' The working folder is the target path without its extension,
                                 ' for example "C:\out\doc.htm" gives "C:\out\doc". A folder of
                                 ' that name is deleted with everything in it before it is
                                 ' created again, but only beside the target of an earlier
                                 ' export; any other folder of that name stops the export.
-                                path = Microsoft.VisualBasic.Left(PfadundDatei.Text, i2 - 1)
+                                path = Microsoft.VisualBasic.Left(PfadundDatei.Text, dotPos - 1)
                                 If Directory.Exists(path) = True Then
                                     If File.Exists(PfadundDatei.Text) = False Then Throw New IOException("Der Ordner '" & path & "' existiert bereits.")
                                     Directory.Delete(path, True)
@@ -122,13 +122,13 @@ Partial Friend Class frmExportieren
                                 If Microsoft.VisualBasic.Right(PfadundDatei.Text, 4) <> ".chm" Then
                                     PfadundDatei.Text = PfadundDatei.Text & ".chm"
                                 End If
-                                Dim i2 As Int16
+                                Dim dotPos As Int16
                                 Dim path As String
                                 Dim bmeNum As Int16
                                 Dim chmName As String
                                 Dim indexName As String
-                                i2 = InStrRev(PfadundDatei.Text, ".")
-                                path = Microsoft.VisualBasic.Left(PfadundDatei.Text, i2 - 1)
+                                dotPos = InStrRev(PfadundDatei.Text, ".")
+                                path = Microsoft.VisualBasic.Left(PfadundDatei.Text, dotPos - 1)
                                 If Directory.Exists(path) = True Then
                                     If File.Exists(PfadundDatei.Text) = False Then Throw New IOException("Der Ordner '" & path & "' existiert bereits.")
                                     Directory.Delete(path, True)
@@ -315,11 +315,11 @@ Partial Friend Class frmExportieren
                                 If Microsoft.VisualBasic.Right(PfadundDatei.Text, 4) <> ".zip" Then
                                     PfadundDatei.Text = PfadundDatei.Text & ".zip"
                                 End If
-                                Dim i3 As Int16
+                                Dim dotPos As Int16
                                 Dim path As String
                                 Dim zipName As String
-                                i3 = InStrRev(PfadundDatei.Text, ".")
-                                path = Microsoft.VisualBasic.Left(PfadundDatei.Text, i3 - 1)
+                                dotPos = InStrRev(PfadundDatei.Text, ".")
+                                path = Microsoft.VisualBasic.Left(PfadundDatei.Text, dotPos - 1)
                                 If Directory.Exists(path) = True Then
                                     If File.Exists(PfadundDatei.Text) = False Then Throw New IOException("Der Ordner '" & path & "' existiert bereits.")
                                     Directory.Delete(path, True)
@@ -357,14 +357,14 @@ Partial Friend Class frmExportieren
                                 path = path.Substring(0, path.Length - 1) 'remove trailing "\"
                                 DatastreamSpeichern(path & ".htm")
 
-                                Using zip1 As ZipFile = New ZipFile()
-                                    zip1.AddFile(path & ".htm", "")
+                                Using archive As ZipFile = New ZipFile()
+                                    archive.AddFile(path & ".htm", "")
                                     ' The page goes to the archive root and the folder goes
                                     ' under its own name, for example "doc.htm" and
                                     ' "doc/images/...". The relative links written above
                                     ' therefore still resolve inside the ZIP.
-                                    zip1.AddDirectory(path, zipName)
-                                    zip1.Save(path & ".zip")
+                                    archive.AddDirectory(path, zipName)
+                                    archive.Save(path & ".zip")
                                 End Using
 
                                 System.IO.Directory.Delete(path, True)
@@ -406,15 +406,15 @@ Partial Friend Class frmExportieren
                     End If
 
                     If MissingFiles > 0 Or MissingPics > 0 Then
-                        Dim str1 As String
+                        Dim msgText As String
                         Dim txtPath As String
 
-                        str1 = ""
+                        msgText = ""
                         If MissingPics > 0 Then
-                            str1 = "Anzahl der Bilder: " & MissingPics.ToString & Chr(13) & Chr(13)
+                            msgText = "Anzahl der Bilder: " & MissingPics.ToString & Chr(13) & Chr(13)
                         End If
                         If MissingFiles > 0 Then
-                            str1 = str1 & "Anzahl der verlinkten Dateien: " & MissingFiles.ToString & Chr(13) & Chr(13)
+                            msgText = msgText & "Anzahl der verlinkten Dateien: " & MissingFiles.ToString & Chr(13) & Chr(13)
                         End If
 
                         ' The list is written next to the target, for example "C:\out\doc.htm
@@ -422,8 +422,8 @@ Partial Friend Class frmExportieren
                         txtPath = PfadundDatei.Text & " - fehlende Dateien.txt"
 
                         My.Computer.FileSystem.WriteAllText(txtPath, errorstream, False, System.Text.Encoding.UTF8)
-                        str1 = str1 & "Genaue Auflistung siehe: " & txtPath
-                        MsgBox(str1, MsgBoxStyle.Critical, "Umbenannte oder verschobene oder gelöschte Dateien...")
+                        msgText = msgText & "Genaue Auflistung siehe: " & txtPath
+                        MsgBox(msgText, MsgBoxStyle.Critical, "Umbenannte oder verschobene oder gelöschte Dateien...")
 
                     End If
                     ' The dialog closes only after an export that did not throw. After an
