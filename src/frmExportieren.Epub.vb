@@ -15,10 +15,10 @@ Partial Class frmExportieren
         Dim Knoten, MainKnoten As TreeNode
         Dim textRange As Object
         Dim selected As String
-        Dim Kopf As String = "<spine toc=""ncx"">" & vbNewLine & "<itemref idref=""title""/>" & vbNewLine
+        Dim spine As String = "<spine toc=""ncx"">" & vbNewLine & "<itemref idref=""title""/>" & vbNewLine
         Dim contentbody As String
         Dim tocbody As String
-        Dim cnt As Int16
+        Dim Nummer As Int16
         Dim Bild, Endung As String
 
         Try
@@ -85,10 +85,10 @@ Partial Class frmExportieren
                     ' characters name the chapter file. "00012" gives RText(12) and
                     ' "bme00012.htm". A name shorter than six characters throws, and the export
                     ' ends in the Catch.
-                    cnt = CShort(Val(Knoten.Name.Substring(1, 5)))
-                    If RText(cnt).Contains("<!-- epub-Impressum -->") Then
+                    Nummer = CShort(Val(Knoten.Name.Substring(1, 5)))
+                    If RText(Nummer).Contains("<!-- epub-Impressum -->") Then
                         'Impressum
-                        WebBrowser1.DocumentText = RText(cnt)
+                        WebBrowser1.DocumentText = RText(Nummer)
                         ' The text range is only read after the page has finished loading; pumping
                         ' messages lets the browser load while this method waits.
                         Do Until WebBrowser1.ReadyState = WebBrowserReadyState.Complete
@@ -160,16 +160,16 @@ Partial Class frmExportieren
                                 tocbody = Replace(tocbody, "[UID]", bid)
                             End If
                         End If
-                    ElseIf RText(cnt).Contains("<!-- epub-Titelbild -->") Then
+                    ElseIf RText(Nummer).Contains("<!-- epub-Titelbild -->") Then
                         'Titelbild
-                        p1 = InStr(RText(cnt), "<img ", CompareMethod.Text)
+                        p1 = InStr(RText(Nummer), "<img ", CompareMethod.Text)
                         If p1 > 0 Then
-                            p2 = InStr(p1, RText(cnt), "src=", CompareMethod.Text)
+                            p2 = InStr(p1, RText(Nummer), "src=", CompareMethod.Text)
                             If p2 > 0 Then
                                 ' The closing quote is searched from p2 + 6, past the opening
                                 ' quote at p2 + 4. The test requires a path of more than five
                                 ' characters.
-                                p1 = InStr(p2 + 6, RText(cnt), Chr(34), CompareMethod.Text)
+                                p1 = InStr(p2 + 6, RText(Nummer), Chr(34), CompareMethod.Text)
                                 If p1 > p2 + 10 Then
                                     'Titelseite erstellen
                                     selected = My.Resources.epubTop
@@ -178,7 +178,7 @@ Partial Class frmExportieren
                                     ' Copies src="..." including both quotes, from 1-based p2 to
                                     ' the closing quote at p1. With src= at 10 and the quote at
                                     ' 25, this is Substring(9, 16).
-                                    selected &= RText(cnt).Substring(p2 - 1, p1 - p2 + 1) & " width=""75%"" />" & vbNewLine & "</div>" & vbNewLine &
+                                    selected &= RText(Nummer).Substring(p2 - 1, p1 - p2 + 1) & " width=""75%"" />" & vbNewLine & "</div>" & vbNewLine &
                                         "<h4>Epub Edition</h4>" & vbNewLine
                                     selected &= "<h5>Erstellt mit &copy; BookME</h5>" & vbNewLine
                                     selected &= "</body>" & vbNewLine & "</html>" & vbNewLine
@@ -188,8 +188,8 @@ Partial Class frmExportieren
                                     My.Computer.FileSystem.WriteAllText(Pfad & "title.htm", selected, False, Encoding.UTF8)
                                     ' The path without quotes starts at 1-based p2 + 5 and has p1
                                     ' - p2 - 5 characters, 10 in the example above.
-                                    Bild = Path.GetFileName(RText(cnt).Substring(p2 + 4, p1 - p2 - 5))
-                                    Endung = LCase(Path.GetExtension(RText(cnt).Substring(p2 + 4, p1 - p2 - 5)))
+                                    Bild = Path.GetFileName(RText(Nummer).Substring(p2 + 4, p1 - p2 - 5))
+                                    Endung = LCase(Path.GetExtension(RText(Nummer).Substring(p2 + 4, p1 - p2 - 5)))
                                     If Bild.Length > 0 And Endung.Length > 0 Then
                                         ' The manifest media type is built from the lower-case
                                         ' extension, so .jpg and .JPG are mapped to give image/jpeg;
@@ -210,7 +210,7 @@ Partial Class frmExportieren
                             selected &= "</body>" & vbNewLine & "</html>" & vbNewLine
                             My.Computer.FileSystem.WriteAllText(Pfad & "title.htm", selected, False, Encoding.UTF8)
                         End If
-                    ElseIf RText(cnt).Contains("<!-- epub-Kapitel -->") Then
+                    ElseIf RText(Nummer).Contains("<!-- epub-Kapitel -->") Then
                         ' Cleared first so that a chapter skipped in single-chapter mode does not
                         ' reuse the previous chapter's text. An empty result leaves the chapter
                         ' out of the manifest, the spine and the table of contents.
@@ -218,12 +218,12 @@ Partial Class frmExportieren
                         ' allCap = 0 exports only the chapter at RTextPtr; any other value exports
                         ' every chapter node.
                         If allCap = 0 Then
-                            If cnt = RTextPtr Then
-                                datastream = GenerateEpub(Knoten.Text, RText(cnt), Pfad)
+                            If Nummer = RTextPtr Then
+                                datastream = GenerateEpub(Knoten.Text, RText(Nummer), Pfad)
                             End If
                         Else
                             'Kapitel
-                            datastream = GenerateEpub(Knoten.Text, RText(cnt), Pfad)
+                            datastream = GenerateEpub(Knoten.Text, RText(Nummer), Pfad)
                         End If
                         If datastream.Length > 0 Then
                             ' The id is the first 8 characters, "bme" plus the five digits, which
@@ -232,9 +232,9 @@ Partial Class frmExportieren
                             DatastreamSpeichern(Pfad & selected)
                             contentbody &= "<item media-type=""application/xhtml+xml"" href=""" &
                                 selected & """ id=""" & selected.Substring(0, 8) & """ />" & vbNewLine
-                            ' Kopf collects the spine entries in tree order, starting with the
+                            ' spine collects the itemref entries in tree order, starting with the
                             ' title page.
-                            Kopf &= "<itemref idref=""" & selected.Substring(0, 8) & """ />" & vbNewLine
+                            spine &= "<itemref idref=""" & selected.Substring(0, 8) & """ />" & vbNewLine
                             playorder += 1
                             tocbody &= "<navPoint id=""" & selected.Substring(0, 8) &
                                 """ playOrder=""" & playorder.ToString.Trim & """>" & vbNewLine
@@ -248,7 +248,7 @@ Partial Class frmExportieren
                 Loop
             End If
             'content.opf fertigstellen
-            contentbody &= "</manifest>" & vbNewLine & Kopf & "</spine>" & vbNewLine & "<guide>" & vbNewLine
+            contentbody &= "</manifest>" & vbNewLine & spine & "</spine>" & vbNewLine & "<guide>" & vbNewLine
             contentbody &= "<reference href=""title.htm"" title=""Cover"" type=""cover"" />" &
                 vbNewLine & "</guide>" & vbNewLine & "</package>" & vbNewLine
             ' The manifest is closed and the spine appended just above, so the epubcontent
