@@ -322,8 +322,7 @@ Partial Class frmExportieren
             ' "bookme:{{" at or after this href is taken, even if it lies in a later anchor.
             tpos = InStr(tpos, temp, "bookme:{{")
             If tpos = 0 Then Exit Do
-            Dim s = Mid(temp, tpos + 9, 5)
-            If s Like "#####" Then
+            If Mid(temp, tpos + 9, 5) Like "#####" Then
                 ' Cuts out "bookme:{{", the five digits and the two characters after them. So
                 ' "bookme:{{00042}}" becomes "bme00042.htm", and the text from tpos+16 on is kept.
                 temp = Strings.Left(temp, tpos - 1) & "bme" & Mid(temp, tpos + 9, 5) & ".htm" & Mid(temp, tpos + 16)
@@ -359,8 +358,7 @@ Partial Class frmExportieren
 
             tpos = InStr(tpos, temp, "bookme:{{")
             If tpos = 0 Then Exit Do
-            Dim s = Mid(temp, tpos + 9, 5)
-            If s Like "#####" Then
+            If Mid(temp, tpos + 9, 5) Like "#####" Then
                 temp = Strings.Left(temp, tpos - 1) & "bme" & Mid(temp, tpos + 9, 5) & ".htm" & Mid(temp, tpos + 16)
             End If
             tpos = InStr(tpos + 12, LCase(temp), "<a")
