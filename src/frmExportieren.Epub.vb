@@ -279,7 +279,6 @@ Partial Class frmExportieren
             Cursor.Current = Cursors.Default
         Catch ex As Exception
             Cursor.Current = Cursors.Default
-            ' Inside Catch, Err.Description holds the exception's message.
             MsgBox("Beim Exportieren im EPUB-Format ist ein Fehler aufgetreten!" & vbCr & vbCr & "Fehler: " & Err.Description, MsgBoxStyle.Critical, "Hinweis")
         End Try
     End Sub

@@ -2,7 +2,6 @@ Partial Friend Class frmExportieren
 	Inherits System.Windows.Forms.Form
 	
 	Private Sub DurchsuchenButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles DurchsuchenButton.Click
-        ' Any failing statement here is skipped silently, and the rest still runs.
         On Error Resume Next
         ' This dialog belongs to the main form, so every setting is set again here instead of
         ' relying on earlier use.
