@@ -170,7 +170,7 @@ Partial Friend Class frmExportieren
         Dim p As Short
         Dim TextHtm As String
         Dim Pfad As String
-        Dim Name As String
+        Dim Ordnername As String
 
         Try
             Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
@@ -204,9 +204,9 @@ Partial Friend Class frmExportieren
             'Namen der Datei (ohne Pfad) speichern
             p = InStrRev(Replace(Pfad, "/", "\"), "\", -1, CompareMethod.Binary)
             If p = 0 Then
-                Name = Pfad
+                Ordnername = Pfad
             Else
-                Name = Microsoft.VisualBasic.Right$(Pfad, Pfad.Length - p)
+                Ordnername = Microsoft.VisualBasic.Right$(Pfad, Pfad.Length - p)
             End If
 
             ' Every file name below is appended directly, so the folder path must end in a
@@ -233,7 +233,7 @@ Partial Friend Class frmExportieren
             datastream = My.Resources.tocframeset
 
             ' Pfad bei allen Pfadangaben ändern
-            datastream = Replace(datastream, "[PFAD]", Name)   'Reine Dateiname ohne Pfad beim export in den jeweiligen gewählten Pfad
+            datastream = Replace(datastream, "[PFAD]", Ordnername)   'Reine Dateiname ohne Pfad beim export in den jeweiligen gewählten Pfad
             DatastreamSpeichern(PfadundDatei.Text)
 
             ' The root gets id 0 and parent -1 in the table of contents. Its page is always named
