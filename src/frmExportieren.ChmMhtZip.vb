@@ -384,11 +384,11 @@ Partial Class frmExportieren
                     ' The root is always written with the keys "K000000K000011", whatever its node
                     ' name. The selected chapter's record names K000011 first, so it follows
                     ' directly below the root.
-                    datastream = datastream & tempKnoten.Text & Chr(9) & "K000000K000011" & RText(Nummer) & eos
+                    datastream = datastream & tempKnoten.Text & vbTab & "K000000K000011" & RText(Nummer) & eos
 
                     tempKnoten = frmMain.TreeView1.SelectedNode
                     Nummer = Val(Mid(tempKnoten.Name, 2, 5))
-                    datastream = datastream & tempKnoten.Text & Chr(9) & "K000011" & tempKnoten.Name & RText(Nummer) & eos
+                    datastream = datastream & tempKnoten.Text & vbTab & "K000011" & tempKnoten.Name & RText(Nummer) & eos
 
                     If tempKnoten.GetNodeCount(False) > 0 Then
 

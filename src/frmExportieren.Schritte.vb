@@ -411,10 +411,10 @@ Partial Friend Class frmExportieren
 
                         msgText = ""
                         If MissingPics > 0 Then
-                            msgText = "Anzahl der Bilder: " & MissingPics.ToString & Chr(13) & Chr(13)
+                            msgText = "Anzahl der Bilder: " & MissingPics.ToString & vbCr & vbCr
                         End If
                         If MissingFiles > 0 Then
-                            msgText = msgText & "Anzahl der verlinkten Dateien: " & MissingFiles.ToString & Chr(13) & Chr(13)
+                            msgText = msgText & "Anzahl der verlinkten Dateien: " & MissingFiles.ToString & vbCr & vbCr
                         End If
 
                         ' The list is written next to the target, for example "C:\out\doc.htm
