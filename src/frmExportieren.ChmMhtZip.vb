@@ -43,13 +43,13 @@ Partial Class frmExportieren
             If Dir(Projektverzeichnis & "\images", vbDirectory) = "" Then MkDir(Projektverzeichnis & "\images")
 
             pos = InStrRev(Replace(Projektverzeichnis, "/", "\"), "\")
-            Dim Bild As String
+            Dim Ordnername As String
 
             If pos = 0 Then
-                Bild = Projektverzeichnis & "\"
+                Ordnername = Projektverzeichnis & "\"
             Else
-                ' Bild is the last folder name plus a backslash, e.g. "Hilfe\".
-                Bild = Strings.Right(Projektverzeichnis, Len(Projektverzeichnis) - pos) & "\"
+                ' Ordnername is the last folder name plus a backslash, e.g. "Hilfe\".
+                Ordnername = Strings.Right(Projektverzeichnis, Len(Projektverzeichnis) - pos) & "\"
             End If
 
 
@@ -77,7 +77,7 @@ Partial Class frmExportieren
             ' For example, chapter 1 gives "bme00001.htm", the default topic.
             Pointer = "bme" & Format(Nummer, "00000") & ".htm"
             Dim temp As String
-            temp = PathChange2(RText(Nummer), Projektverzeichnis)
+            temp = CopyPicturesForPageInFolder(RText(Nummer), Projektverzeichnis)
             temp = InternalLinkChm(temp)
             temp = Replace(temp, "\", "/")
 
@@ -122,7 +122,7 @@ Partial Class frmExportieren
 
 
             'HHC
-            If tempKnoten.GetNodeCount(False) > 0 Then EnumChildrenChm(tempKnoten, datastream, TOCstream, 0, Bild, Projektverzeichnis)
+            If tempKnoten.GetNodeCount(False) > 0 Then EnumChildrenChm(tempKnoten, datastream, TOCstream, 0, Ordnername, Projektverzeichnis)
 
             datastream = datastream & PicNames & vbCrLf & "[INFOTYPES]" & vbCrLf & vbCrLf
 
@@ -305,50 +305,50 @@ Partial Class frmExportieren
                           ByVal Verzeichnis As String, ByVal Pfad As String)
 
         ' Fehler dedektieren
-        Dim temp As String = "bme?????.htm"
+        Dim datei As String = "bme?????.htm"
         Try
 
-            Dim Enum1 As TreeNode
+            Dim Knoten As TreeNode
 
             lLevel += 1
             If n.GetNodeCount(False) = 0 Then
             Else
 
-                Enum1 = n.FirstNode
+                Knoten = n.FirstNode
 
                 Do
-                    temp = "bme" & Format(Val(Mid(Enum1.Name, 2, 5)), "00000") & ".htm"
-                    daten = daten & temp & vbCrLf
+                    datei = "bme" & Format(Val(Mid(Knoten.Name, 2, 5)), "00000") & ".htm"
+                    daten = daten & datei & vbCrLf
 
                     ' Only entries with children open a nested list and get the folder image.
                     ' Leaves are plain entries.
-                    If Enum1.GetNodeCount(False) <> 0 Then
+                    If Knoten.GetNodeCount(False) <> 0 Then
                         tocdaten = tocdaten & " <LI> <OBJECT type=" & Chr(34) & "text/sitemap" & Chr(34) & ">" & vbCrLf & _
-                        " <param name=" & Chr(34) & "Name" & Chr(34) & " value=" & Chr(34) & maskChar(Enum1.Text) & Chr(34) & ">" & vbCrLf & _
-                        " <param name=" & Chr(34) & "Local" & Chr(34) & " value=" & Chr(34) & temp & Chr(34) & ">" & vbCrLf & _
+                        " <param name=" & Chr(34) & "Name" & Chr(34) & " value=" & Chr(34) & maskChar(Knoten.Text) & Chr(34) & ">" & vbCrLf & _
+                        " <param name=" & Chr(34) & "Local" & Chr(34) & " value=" & Chr(34) & datei & Chr(34) & ">" & vbCrLf & _
                         " <param name=" & Chr(34) & "ImageNumber" & Chr(34) & " value=" & Chr(34) & "1" & Chr(34) & ">" & vbCrLf & _
                         " </OBJECT>" & vbCrLf & _
                         " <UL>" & vbCrLf
                     Else
                         tocdaten = tocdaten & " <LI> <OBJECT type=" & Chr(34) & "text/sitemap" & Chr(34) & ">" & vbCrLf & _
-                        " <param name=" & Chr(34) & "Name" & Chr(34) & " value=" & Chr(34) & maskChar(Enum1.Text) & Chr(34) & ">" & vbCrLf & _
-                        " <param name=" & Chr(34) & "Local" & Chr(34) & " value=" & Chr(34) & temp & Chr(34) & ">" & vbCrLf & _
+                        " <param name=" & Chr(34) & "Name" & Chr(34) & " value=" & Chr(34) & maskChar(Knoten.Text) & Chr(34) & ">" & vbCrLf & _
+                        " <param name=" & Chr(34) & "Local" & Chr(34) & " value=" & Chr(34) & datei & Chr(34) & ">" & vbCrLf & _
                         " </OBJECT>" & vbCrLf
                     End If
 
-                    Dim Inhalt As String = PathChange2(RText(Val(Mid(Enum1.Name, 2, 5))), Pfad)
+                    Dim Inhalt As String = CopyPicturesForPageInFolder(RText(Val(Mid(Knoten.Name, 2, 5))), Pfad)
                     Inhalt = InternalLink(Inhalt)
                     Inhalt = Replace(Inhalt, "\", "/")
-                    My.Computer.FileSystem.WriteAllText(Pfad & temp, International(Inhalt), False, System.Text.Encoding.UTF8)
+                    My.Computer.FileSystem.WriteAllText(Pfad & datei, International(Inhalt), False, System.Text.Encoding.UTF8)
 
-                    EnumChildrenChm(Enum1, daten, tocdaten, lLevel, Verzeichnis, Pfad)
+                    EnumChildrenChm(Knoten, daten, tocdaten, lLevel, Verzeichnis, Pfad)
                     ' This closes the <UL> opened for n: by its own entry in the parent's loop, or
                     ' by the opening list of the TOC for the start node.
-                    If Enum1 Is n.LastNode Then
+                    If Knoten Is n.LastNode Then
                         tocdaten = tocdaten & "</UL>" & vbCrLf
                         Exit Do
                     End If
-                    Enum1 = Enum1.NextNode
+                    Knoten = Knoten.NextNode
 
                 Loop
 
@@ -357,7 +357,7 @@ Partial Class frmExportieren
 
         Catch ex As Exception
             Cursor.Current = Cursors.Default
-            MsgBox("Beim Exportieren von '" & temp & "' ist ein Fehler aufgetreten!" & vbCr & vbCr & "Fehler: " & Err.Description, _
+            MsgBox("Beim Exportieren von '" & datei & "' ist ein Fehler aufgetreten!" & vbCr & vbCr & "Fehler: " & Err.Description, _
                    MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Hinweis")
         End Try
 
@@ -384,11 +384,11 @@ Partial Class frmExportieren
                     ' The root is always written with the keys "K000000K000011", whatever its node
                     ' name. The selected chapter's record names K000011 first, so it follows
                     ' directly below the root.
-                    datastream = datastream & tempKnoten.Text & Chr(9) & "K000000K000011" & RText(Nummer) & eos
+                    datastream = datastream & tempKnoten.Text & vbTab & "K000000K000011" & RText(Nummer) & eos
 
                     tempKnoten = frmMain.TreeView1.SelectedNode
                     Nummer = Val(Mid(tempKnoten.Name, 2, 5))
-                    datastream = datastream & tempKnoten.Text & Chr(9) & "K000011" & tempKnoten.Name & RText(Nummer) & eos
+                    datastream = datastream & tempKnoten.Text & vbTab & "K000011" & tempKnoten.Name & RText(Nummer) & eos
 
                     If tempKnoten.GetNodeCount(False) > 0 Then
 
@@ -487,8 +487,8 @@ Partial Class frmExportieren
             'Hauptverzeichnis
 
             chapt = Val(Mid(tempKnoten.Name, 2, 5))
-            temp = PathChange2(RText(chapt), Projektverzeichnis)
-            temp = PathChange4(temp, Projektverzeichnis)
+            temp = CopyPicturesForPageInFolder(RText(chapt), Projektverzeichnis)
+            temp = CopyLinkedFilesForPageInFolder(temp, Projektverzeichnis)
             temp = InternalLink(temp)
             temp = Replace(temp, "\", "/")
             My.Computer.FileSystem.WriteAllText(Projektverzeichnis & "bme00001.htm", temp, False, System.Text.Encoding.UTF8)

@@ -128,8 +128,8 @@ Partial Friend Class frmExportieren
         ' save call.
         On Error Resume Next
         Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
-        Dim Suchtext As String
-        Dim patext As Object
+        Dim Gesamttext As String
+        Dim TextRange As Object
         Dim Node As TreeNode
 
         datastream = ""
@@ -149,16 +149,16 @@ Partial Friend Class frmExportieren
             System.Windows.Forms.Application.DoEvents()
         End While
         ' Complete Document-structure.
-        patext = WebBrowser1.Document.DomDocument.body.createtextrange
-        patext.Select()
+        TextRange = WebBrowser1.Document.DomDocument.body.createtextrange
+        TextRange.Select()
         ' Show Formatted Text.
         While WebBrowser1.ReadyState <> WebBrowserReadyState.Complete
             System.Windows.Forms.Application.DoEvents()
         End While
         ' Complete Document-structure.
-        Suchtext = Node.Text & vbCrLf & vbCrLf & patext.Text
-        EnumChildrenText(Node, Suchtext)
-        datastream = Suchtext
+        Gesamttext = Node.Text & vbCrLf & vbCrLf & TextRange.Text
+        EnumChildrenText(Node, Gesamttext)
+        datastream = Gesamttext
         DatastreamSpeichern(PfadundDatei.Text)
         datastream = ""
 
@@ -170,7 +170,7 @@ Partial Friend Class frmExportieren
         Dim p As Short
         Dim TextHtm As String
         Dim Pfad As String
-        Dim Name As String
+        Dim Ordnername As String
 
         Try
             Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
@@ -204,9 +204,9 @@ Partial Friend Class frmExportieren
             'Namen der Datei (ohne Pfad) speichern
             p = InStrRev(Replace(Pfad, "/", "\"), "\", -1, CompareMethod.Binary)
             If p = 0 Then
-                Name = Pfad
+                Ordnername = Pfad
             Else
-                Name = Microsoft.VisualBasic.Right$(Pfad, Pfad.Length - p)
+                Ordnername = Microsoft.VisualBasic.Right$(Pfad, Pfad.Length - p)
             End If
 
             ' Every file name below is appended directly, so the folder path must end in a
@@ -233,7 +233,7 @@ Partial Friend Class frmExportieren
             datastream = My.Resources.tocframeset
 
             ' Pfad bei allen Pfadangaben ändern
-            datastream = Replace(datastream, "[PFAD]", Name)   'Reine Dateiname ohne Pfad beim export in den jeweiligen gewählten Pfad
+            datastream = Replace(datastream, "[PFAD]", Ordnername)   'Reine Dateiname ohne Pfad beim export in den jeweiligen gewählten Pfad
             DatastreamSpeichern(PfadundDatei.Text)
 
             ' The root gets id 0 and parent -1 in the table of contents. Its page is always named
@@ -242,7 +242,7 @@ Partial Friend Class frmExportieren
 
             Lfnr = (Val(Mid$(Node.Name, 2, 5))) 'Lfnr speichern
 
-            TextHtm = PathChange2(RText(Lfnr), Pfad)
+            TextHtm = CopyPicturesForPageInFolder(RText(Lfnr), Pfad)
             TextHtm = InternalLink(TextHtm)                                             'Alle internen Verlinkungen auf ".htm" ändern
             ' The slash replacement runs after the path and link rewrites, so paths produced by
             ' them are converted too.
@@ -306,7 +306,7 @@ Partial Friend Class frmExportieren
 
                     ' Pfad bei allen Pfadangaben ändern
                     Dim TextHtm As String
-                    TextHtm = PathChange2(RText(Val(Mid$(node.Name, 2, 5))), Pfad)
+                    TextHtm = CopyPicturesForPageInFolder(RText(Val(Mid$(node.Name, 2, 5))), Pfad)
                     TextHtm = InternalLink(TextHtm)                                                 'Alle internen Verlinkungen auf ".htm" ändern
                     TextHtm = Replace(TextHtm, "\", "/", Compare:=CompareMethod.Binary)             'Alle internen Verlinkungen von "\" auf "/" ändern
                     My.Computer.FileSystem.WriteAllText(Pfad & datei, TextHtm, False, System.Text.Encoding.UTF8)
@@ -327,7 +327,7 @@ Partial Friend Class frmExportieren
     End Sub
     ''' <summary>
     ''' Same ids, files and table-of-contents lines as EnumChildrenHtml, but each page also passes
-    ''' through PathChange4.
+    ''' through CopyLinkedFilesForPageInFolder.
     ''' </summary>
     Private Sub EnumChildrenHtmlZip(ByRef n As TreeNode, ByRef daten As String, ByRef lnr As Integer, ByRef NeueLfr() As Short, ByVal Pfad As String)
         Dim node As TreeNode
@@ -358,8 +358,8 @@ Partial Friend Class frmExportieren
 
                     ' Pfad bei allen Pfadangaben ändern
                     Dim TextHtm As String
-                    TextHtm = PathChange2(RText(Val(Mid$(node.Name, 2, 5))), Pfad)
-                    TextHtm = PathChange4(TextHtm, Pfad)
+                    TextHtm = CopyPicturesForPageInFolder(RText(Val(Mid$(node.Name, 2, 5))), Pfad)
+                    TextHtm = CopyLinkedFilesForPageInFolder(TextHtm, Pfad)
                     TextHtm = InternalLink(TextHtm)                             'Alle internen Verlinkungen auf ".htm" ändern
                     TextHtm = Replace(TextHtm, "\", "/", Compare:=CompareMethod.Binary)         'Alle internen Verlinkungen von "\" auf "/" ändern
                     My.Computer.FileSystem.WriteAllText(Pfad & datei, TextHtm, False, System.Text.Encoding.UTF8)
