@@ -283,7 +283,7 @@ Partial Class frmExportieren
                         If Not File.Exists(Pfad & "files" & tFileName2) Then
                             My.Computer.FileSystem.CopyFile(tFileName1, Pfad & "files" & tFileName2)
                         End If
-                        ' For CHM the link is relative to the output folder, e.g. "files\x.pdf".
+                        ' The link is relative to the output folder, e.g. "files\x.pdf".
                         temp = Replace(temp, prefix + tFileName, "href=""files" & tFileName2)
                     Else
                         If InStr(errorstream, tFileName1) = 0 Then

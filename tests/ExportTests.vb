@@ -264,7 +264,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub PathChangeCopiesPicturesAndListsMissingOnce()
+    Public Sub CopyPicturesCopiesEachPictureAndListsMissingOnce()
         Dim Missing As String = "<img src=""file://" & Pics & "/fehlt.png"">"
         Dim Page As String = Pic("bild.png") & Missing & Missing & "<img src=""rel/x.png""><td background=""file://" & Pics & "/bild.png"">"
         For Each Rule In {"CopyPicturesForPageBesideFolder", "CopyPicturesForPageInFolder"}
