@@ -83,7 +83,6 @@ Friend Class frmHyperlink
 
     Private Sub Dateiname_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Dateiname.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
         ' Escape and Enter in the text box act as Abbrechen and OK.
         If KeyCode = System.Windows.Forms.Keys.Escape Then
             AbbrechenButton_Click(AbbrechenButton, New System.EventArgs())

@@ -74,7 +74,6 @@ Partial Friend Class frmVPwt
 
     Private Sub txtPassword_KeyDown(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtPassword.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
-        Dim Shift As Short = eventArgs.KeyData \ &H10000
 
         If KeyCode = System.Windows.Forms.Keys.Escape Then
             AbbrechenButton_Click(eventSender, New System.EventArgs)
