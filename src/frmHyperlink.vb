@@ -4,7 +4,7 @@ Friend Class frmHyperlink
 	Private DateiTyp As String
 	Private AnkerName() As String
 
-    Private Sub AbbrechenButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles AbbrechenButton.Click, AbbrechenButton.Click
+    Private Sub AbbrechenButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles AbbrechenButton.Click
         Close()
 	End Sub
 
