@@ -1,5 +1,5 @@
 ' Stands in for Internet Explorer's HTML engine (MSHTML) behind System.Windows.Forms.WebBrowser,
-' which Mono lacks: the page is one HTML string, shown as source in a TextBox (STANDINS.md 1).
+' which Mono lacks: the page is one HTML string, shown as source in a TextBox.
 ' WebBrowserDom.vb holds the late-bound DomDocument objects and the string work.
 
 Namespace Global.System.Windows.Forms

@@ -1,6 +1,6 @@
 ' Stands in for Internet Explorer's HTML engine (MSHTML) behind System.Windows.Forms.WebBrowser:
 ' the DomDocument objects that callers reach by late binding (document, selection, text range,
-' window event) and the work on the page string (STANDINS.md 1).
+' window event) and the work on the page string.
 
 Namespace Global.System.Windows.Forms
 

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports System.Drawing
 
-''' <summary>Editor jobs (issue 5): each test edits the root page through frmMain as a user does.</summary>
+''' <summary>Editor: each test edits the root page through frmMain as a user does.</summary>
 <Collection("BookME")>
 Public Class EditorTests
     Private Const Page As String = "<html>" & vbCrLf & "<head>" & vbCrLf & "<title>Alt</title>" & vbCrLf & "</head>" & vbCrLf &

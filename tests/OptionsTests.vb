@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Net.Sockets
 Imports System.Reflection
 
-''' <summary>Options, tip of the day, help, info, licence and update check (jobs 28 to 34).</summary>
+''' <summary>Options, tip of the day, help, info, licence and update check.</summary>
 <Collection("BookME")>
 Public Class OptionsTests
     Private ReadOnly CfgPath As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "App", "AppInfo", "BookME4Portable.cfg")

@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Jobs C11-C19 (tree of chapters and documents, search all pages, history, read only) through
+''' The tree of chapters and documents, search over all pages, history and read only, through
 ''' frmMain's own buttons and menu entries, then the rules beneath them.
 ''' </summary>
 <Collection("BookME")>
@@ -100,7 +100,7 @@ Public Class TreeTests
     End Sub
 #End Region
 
-#Region "Jobs"
+#Region "Buttons and menu entries"
     <Fact>
     Public Sub NewChapterAndDocumentComeFromTemplatesAndOpenTheRenameBox()
         Ui(Sub()
