@@ -260,7 +260,7 @@ Partial Public Class frmMain
                 If Suchwörter(s).Length > 0 Then i += 1 : SuchtextUND(i) = Suchwörter(s)
                 If i = UBound(SuchtextUND) Then Exit For
             Next
-            Call SucheText2(n)
+            Call SucheTextUND(n)
         Else
             Call SucheText(n)
         End If
@@ -344,7 +344,7 @@ Partial Public Class frmMain
 
     'Suchtext1, 2, 3....--> Text soll an der Stelle suchtext1, 2, 3. vorkommen..
     'ohne Rücksicht auf eine besondere Reihenfolge
-    Private Sub SucheText2(ByVal n As TreeNode)
+    Private Sub SucheTextUND(ByVal n As TreeNode)
         Dim start As Integer, z, i As Short
         Dim Gefunden As Boolean = False
         Dim ed As Integer
@@ -405,7 +405,7 @@ Partial Public Class frmMain
 
         Dim node As TreeNode
         For Each node In n.Nodes
-            SucheText2(node)
+            SucheTextUND(node)
         Next
     End Sub
 
